@@ -1,0 +1,540 @@
+Imports System.IO.Stream
+Imports System.Security.Cryptography
+Partial Public Class Table
+    Inherits System.Windows.Forms.Form
+
+    Private Sub CheckQuatorzeNTwo()
+
+        NumQuatorzeMade(2) = 0
+        ' A 32-card deck has four cards of each rank, so a Byte counter never goes above 4.
+        Dim intCountTen As Byte = 0
+        Dim intCountKnave As Byte = 0
+        Dim intCountQueen As Byte = 0
+        Dim intCountAce As Byte = 0
+        Dim intCountKing As Byte = 0
+
+        ' Cards is indexed 1 to 32, one slot for each card in the deck.
+        For count As Short = 1 To 32
+            If Cards(count).Position = CardPosition.InHandOpponent Then
+                If Cards(count).Value = Ranks.Ten Then
+                    intCountTen += 1
+                ElseIf Cards(count).Value = Ranks.Jack Then
+                    intCountKnave += 1
+                ElseIf Cards(count).Value = Ranks.Queen Then
+                    intCountQueen += 1
+                ElseIf Cards(count).Value = Ranks.King Then
+                    intCountKing += 1
+                ElseIf Cards(count).Value = Ranks.Ace Then
+                    intCountAce += 1
+                End If
+            End If
+        Next
+
+        ' Unlike CheckQuatorzeNOne, every rank with four or three cards is scored here, four cards
+        ' for 14 and three for 3, so one hand can be scored more than once.
+        If intCountAce = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Ace
+            PrintScoreQuatorze(Players.North, 14)
+        End If
+        If intCountKing = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.King
+            PrintScoreQuatorze(Players.North, 14)
+        End If
+        If intCountQueen = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Queen
+            PrintScoreQuatorze(Players.North, 14)
+        End If
+        If intCountKnave = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Jack
+            PrintScoreQuatorze(Players.North, 14)
+        End If
+        If intCountTen = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Ten
+            PrintScoreQuatorze(Players.North, 14)
+        End If
+
+        If intCountAce = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Ace
+            PrintScoreQuatorze(Players.North, 3)
+        End If
+        If intCountKing = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.King
+            PrintScoreQuatorze(Players.North, 3)
+        End If
+        If intCountQueen = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Queen
+            PrintScoreQuatorze(Players.North, 3)
+        End If
+        If intCountKnave = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Jack
+            PrintScoreQuatorze(Players.North, 3)
+        End If
+        If intCountTen = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Ten
+            PrintScoreQuatorze(Players.North, 3)
+        End If
+
+
+        ' North's claim is cleared after scoring, so later checks see a count of 0 and NoRank.
+        NumQuatorzeMade(2) = 0
+        ValQuatorze(2) = Ranks.NoRank
+    End Sub
+    ''' <summary>
+    ''' This counts the cards of each rank in North's hand, Tens up to Aces.
+    ''' </summary>
+    Private Sub CheckQuatorzeNOne()
+        NumQuatorzeMade(2) = 0
+        Dim intCountTen As Byte = 0
+        Dim intCountKnave As Byte = 0
+        Dim intCountQueen As Byte = 0
+        Dim intCountAce As Byte = 0
+        Dim intCountKing As Byte = 0
+
+        For count As Short = 1 To 32
+            If Cards(count).Position = CardPosition.InHandOpponent Then
+                If Cards(count).Value = Ranks.Ten Then
+                    intCountTen += 1
+                ElseIf Cards(count).Value = Ranks.Jack Then
+                    intCountKnave += 1
+                ElseIf Cards(count).Value = Ranks.Queen Then
+                    intCountQueen += 1
+                ElseIf Cards(count).Value = Ranks.King Then
+                    intCountKing += 1
+                ElseIf Cards(count).Value = Ranks.Ace Then
+                    intCountAce += 1
+                End If
+            End If
+        Next
+
+        ' The ElseIf chain keeps only one set: any four beats any three, and within each size the
+        ' order is Ace, King, Queen, Jack, Ten. The set is stored as North's claim for
+        ' CheckWinnerQuatorze, and it is announced only when North is elder.
+        If intCountAce = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Ace
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Quatorze Aces.", Mode.Normal)
+            End If
+        ElseIf intCountKing = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.King
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Quatorze Kings.", Mode.Normal)
+            End If
+        ElseIf intCountQueen = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Queen
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Quatorze Queens.", Mode.Normal)
+            End If
+        ElseIf intCountKnave = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Jack
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Quatorze Jacks.", Mode.Normal)
+            End If
+        ElseIf intCountTen = 4 Then
+            NumQuatorzeMade(2) = 4
+            ValQuatorze(2) = Ranks.Ten
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Quatorze Tens.", Mode.Normal)
+            End If
+        ElseIf intCountAce = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Ace
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Trio Aces.", Mode.Normal)
+            End If
+        ElseIf intCountKing = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.King
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Trio Kings.", Mode.Normal)
+            End If
+        ElseIf intCountQueen = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Queen
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Trio Queens.", Mode.Normal)
+            End If
+        ElseIf intCountKnave = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Jack
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Trio Jacks.", Mode.Normal)
+            End If
+        ElseIf intCountTen = 3 Then
+            NumQuatorzeMade(2) = 3
+            ValQuatorze(2) = Ranks.Ten
+            If Elder = Players.North Then
+                UpdateStatus(My.Settings.Nname & " Trio Tens.", Mode.Normal)
+            End If
+        Else
+            NumQuatorzeMade(2) = 0
+            ValQuatorze(2) = Ranks.NoRank
+            If Elder = Players.North AndAlso NumQuatorzeMade(2) = 0 Then
+                UpdateStatus(My.Settings.Nname & " Quatorze Pass", Mode.Normal)
+            End If
+        End If
+    End Sub
+
+    Private Sub CheckWinnerQuatorze()
+        ' Index 1 holds South's claim and index 2 holds North's. Four of a kind beats three, and
+        ' equal counts are decided by rank.
+        If NumQuatorzeMade(1) = 0 And NumQuatorzeMade(2) = 0 Then
+            UpdateStatus("Nobody has Quatorze.", Mode.Normal)
+            QuatorzeToBeMade(1) = False
+            QuatorzeToBeMade(2) = False
+        Else
+            If Elder = Players.South Then
+                If NumQuatorzeMade(1) > NumQuatorzeMade(2) Then
+                    UpdateStatus(My.Settings.Nname & " GOOD.", Mode.Normal)
+                    NumQuatorzeMade(1) = 0
+                    ' South's count is cleared before CheckQuatorzePlayerTwo runs.
+                    CheckQuatorzePlayerTwo()
+                ElseIf NumQuatorzeMade(1) < NumQuatorzeMade(2) Then
+                    If NumQuatorzeMade(2) = 4 Then
+                        UpdateStatus(My.Settings.Nname & " NOT GOOD Quatorze.", Mode.Normal)
+                    End If
+                    If NumQuatorzeMade(2) = 3 Then
+                        UpdateStatus(My.Settings.Nname & " NOT GOOD Trio.", Mode.Normal)
+                    End If
+                    ' North's set is marked to be made and South's flag is cleared.
+                    QuatorzeToBeMade(2) = True
+                    QuatorzeToBeMade(1) = False
+                ElseIf NumQuatorzeMade(1) = NumQuatorzeMade(2) Then
+                    UpdateStatus(My.Settings.Nname & " EQUAL", Mode.Normal)
+                    If ValQuatorze(1) = Ranks.Ace Then UpdateStatus(My.Settings.Pname & " Aces.", Mode.Normal)
+                    If ValQuatorze(1) = Ranks.King Then UpdateStatus(My.Settings.Pname & " Kings.", Mode.Normal)
+                    If ValQuatorze(1) = Ranks.Queen Then UpdateStatus(My.Settings.Pname & " Queens.", Mode.Normal)
+                    If ValQuatorze(1) = Ranks.Jack Then UpdateStatus(My.Settings.Pname & " Jacks.", Mode.Normal)
+                    If ValQuatorze(1) = Ranks.Ten Then UpdateStatus(My.Settings.Pname & " Tens.", Mode.Normal)
+                    ' This rank comparison relies on the numeric order of Ranks. If the ranks are
+                    ' equal, neither branch runs and no flag is set.
+                    If ValQuatorze(2) > ValQuatorze(1) Then
+                        If ValQuatorze(2) = Ranks.Ace Then UpdateStatus(My.Settings.Nname & " NOT GOOD Aces.", Mode.Normal)
+                        If ValQuatorze(2) = Ranks.King Then UpdateStatus(My.Settings.Nname & " NOT GOOD Kings.", Mode.Normal)
+                        If ValQuatorze(2) = Ranks.Queen Then UpdateStatus(My.Settings.Nname & " NOT GOOD Queens.", Mode.Normal)
+                        If ValQuatorze(2) = Ranks.Jack Then UpdateStatus(My.Settings.Nname & " NOT GOOD Jacks.", Mode.Normal)
+                        If ValQuatorze(2) = Ranks.Ten Then UpdateStatus(My.Settings.Nname & " NOT GOOD Tens.", Mode.Normal)
+
+                        QuatorzeToBeMade(2) = True
+                        QuatorzeToBeMade(1) = False
+                    ElseIf ValQuatorze(2) < ValQuatorze(1) Then
+                        UpdateStatus(My.Settings.Nname & " GOOD.", Mode.Normal)
+                        CheckQuatorzePlayerTwo()
+                        FirstTime = False
+                    End If
+                End If
+            End If
+
+            If Elder = Players.North Then
+                ' If North holds more cards of a kind, CheckQuatorzeNTwo scores North's set.
+                If NumQuatorzeMade(2) > NumQuatorzeMade(1) Then
+                    UpdateStatus(My.Settings.Pname & " GOOD.", Mode.Normal)
+                    CheckQuatorzeNTwo()
+                ElseIf NumQuatorzeMade(2) < NumQuatorzeMade(1) Then
+                    UpdateStatus(My.Settings.Pname & " NOT GOOD.", Mode.Normal)
+                    QuatorzeToBeMade(1) = True
+                    QuatorzeToBeMade(2) = False
+                ElseIf NumQuatorzeMade(2) = NumQuatorzeMade(2) Then
+                    UpdateStatus(My.Settings.Pname & " EQUAL", Mode.Normal)
+                    If ValQuatorze(2) = Ranks.Ace Then UpdateStatus(My.Settings.Nname & " Aces.", Mode.Normal)
+                    If ValQuatorze(2) = Ranks.King Then UpdateStatus(My.Settings.Nname & " Kings.", Mode.Normal)
+                    If ValQuatorze(2) = Ranks.Queen Then UpdateStatus(My.Settings.Nname & " Queens.", Mode.Normal)
+                    If ValQuatorze(2) = Ranks.Jack Then UpdateStatus(My.Settings.Nname & " Jacks.", Mode.Normal)
+                    If ValQuatorze(2) = Ranks.Ten Then UpdateStatus(My.Settings.Nname & " Tens.", Mode.Normal)
+                    If ValQuatorze(1) > ValQuatorze(2) Then
+                        UpdateStatus(My.Settings.Pname & " NOT GOOD.", Mode.Normal)
+                        QuatorzeToBeMade(1) = True
+                        QuatorzeToBeMade(2) = False
+                    Else
+                        UpdateStatus(My.Settings.Pname & " GOOD.", Mode.Normal)
+                        CheckQuatorzeNTwo()
+                    End If
+                End If
+
+            End If
+        End If
+
+
+    End Sub
+
+    Private Sub DeselectingCardsQuatorze()
+
+        ' Setting FirstTime back to True lets the next card clicked set the rank again. South's
+        ' count and rank are cleared with it.
+        FirstTime = True
+        NumQuatorzeMade(1) = 0
+        ValQuatorze(1) = Ranks.NoRank
+        SortSouthSuits()
+
+    End Sub
+    Private Sub ClickForQuatorze(ByVal TheCard As Short)
+
+
+        ' Clicks are ignored unless it is the player's turn.
+        If PlayersTurn = False Then Return
+
+        ' This compares the rank's numeric value, so ranks below 10 are refused before any
+        ' selection state changes.
+        If Cards(TheCard).Value < 10 Then
+            MessageBox.Show(My.Settings.Pname & " Quatorze cards must be value of 10 or higher.Click De-select to start again or card right suit.", _
+                "Wrong Card", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+            Return
+        Else
+
+            ' Each accepted card is lifted 10 pixels. A card already at Top 480 is ignored, so it
+            ' is not counted again.
+            If TheCards(TheCard).Top = 480 Then Return
+            ' The first card accepted after a reset fixes the rank that every later card must
+            ' match.
+            If FirstTime = True Then
+                ValQuatorze(1) = Cards(TheCard).Value
+                FirstTime = False
+
+            End If
+
+            If Not Cards(TheCard).Value = ValQuatorze(1) Then
+                MessageBox.Show(My.Settings.Pname & " this card is not of same value.Click De-select to start again or card right suit.", _
+                                "Wrong Suit", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+
+                Return
+            Else
+                TheCards(TheCard).Padding = New Padding(2, 2, 2, 2)
+                TheCards(TheCard).BorderStyle = BorderStyle.FixedSingle
+
+                TheCards(TheCard).BackColor = Color.Blue
+                ' The count rises once for each accepted card and becomes South's claim in
+                ' CheckWinnerQuatorze.
+                NumQuatorzeMade(1) += 1
+                TheCards(TheCard).Top = (TheCards(TheCard).Top - 10)
+                ' The declare button appears only once at least one card has been accepted.
+                BtnDeclare.Visible = True
+                BtnDeclare.BringToFront()
+
+            End If
+
+
+        End If
+
+    End Sub
+
+    Private Sub DeselectingCardsSequence()
+        ' This clears South's run selection: suit, length, last clicked card and top card. The
+        ' next card picked then starts a new run.
+        FirstTime = True
+        SuitPoints(1) = Suits.NoSuit
+        NumSequenceMade(1) = 0
+        LastClickedSeq = 0
+        HighestCardSequence(1) = Ranks.NoRank
+        SortSouthSuits()
+    End Sub
+
+
+    Private Function CheckNextInRun(ByVal CurrentCard As Ranks, ByVal WhatSuit As Suits) As Short
+        Dim TheNextInRun As Short = 0 'Save value just after the run.
+
+        'Search all hand and pass down all nnumbers in the hand. 
+        'Search to see if there is say A in hand then look for the C
+        For count As Short = 1 To UBound(CardsHand)
+            ' This relies on Ranks being consecutive numbers, so that CurrentCard + 1 is the next
+            ' rank up.
+            If Cards(CardsHand(count)).Value = CType(CurrentCard + 1, Ranks) Then
+                If Cards(CardsHand(count)).TheSuit = WhatSuit Then
+                    ' Returns the slot index in CardsHand, not the card number. Slots start at 1,
+                    ' so 0 is free to mean that no next card was found.
+                    Return count
+                End If
+            End If
+        Next
+
+
+        Return TheNextInRun
+
+    End Function
+
+    Private Sub CheckOtherSequenceP()
+        Dim FirstValue As Integer
+        Dim count As Integer
+        Dim intNoMoreRuns As Byte = 0
+        Dim intPassValue As Byte = 1
+        Dim intCountCard As Integer
+        Dim SecondValue As Integer
+
+        ' Slots 1 to 12 are filled with the card numbers of South's hand, so the hand is expected
+        ' to hold 12 cards. Slot 0 stays unused.
+        ReDim CardsHand(12)
+
+        For count = 1 To 32
+
+            If Cards(count).Position = CardPosition.InHandPlayer Then
+
+                CardsHand(intPassValue) = count
+                intPassValue = CType(intPassValue + 1, Byte)
+            End If
+        Next
+
+
+        count = 1
+        ' The scan follows each run link by link. When a card has a same-suit card one rank
+        ' higher, count jumps to that card's slot and SecondValue counts the link. When the chain
+        ' breaks, count is on the run's top card. Example: 7, 8 and 9 of hearts give two links, so
+        ' SecondValue = 2 and the run is 3 long.
+        While count <> UBound(CardsHand) + 1
+            'pass vlaue just gone thru.
+            intCountCard = CheckNextInRun(Cards(CardsHand(count)).Value, Cards(CardsHand(count)).TheSuit)
+            'First time through count value send up and check is count vlue is nor greater then ubound.
+            'Run through and get value until the run is broken then put forst valkue int passvalue. So that we know where to start thinking about the sequence. 
+            'Then loop thru gain hoiw many has been added to the run the send the count number thru the loop and add one to 
+            'the amount of cards in the seduence. ByVal the end of the run the number will have 2 added. this is for sending back in X.
+            ' X will be = to cardsinrunadded to total number so 2 + 1 =3. Uses will get a take it wont be 1 in 4 Noy one ins sequence 1. so you got to send back 
+            'the addition amount plus one and that will be the sequence that uses got.
+            'First check is next in run then if the call to the function does equal 0 as nothing found. Only need to check is Firstvalue = 0 as 2 has to be
+            'set no matter what, even when run has been found,so that a card that is not in run can be looked for.
+            '
+            If intCountCard > 0 Then
+
+                If FirstValue = 0 Then FirstValue = count
+                count = intCountCard
+                SecondValue = SecondValue + 1
+
+            Else
+
+                ' At least two links means three or more cards in a row, the shortest run that
+                ' scores. Every run found is scored, not only the longest.
+                If SecondValue >= 2 Then
+
+
+                    NumSequenceMade(1) = SecondValue + 1
+
+                    ' The suit is read from the card where the chain broke, which is the top card
+                    ' of the run and so has the run's suit.
+                    TheSeqSuit(1) = CType(Cards(CardsHand(count)).TheSuit, Suits)
+
+                    If NumSequenceMade(1) = 3 Then
+                        PrintScoreSequence(Players.South, 3)
+                    ElseIf NumSequenceMade(1) = 4 Then
+                        PrintScoreSequence(Players.South, 4)
+                    ElseIf NumSequenceMade(1) = 5 Then
+                        PrintScoreSequence(Players.South, 5)
+                    ElseIf NumSequenceMade(1) = 6 Then
+                        PrintScoreSequence(Players.South, 6)
+                    ElseIf NumSequenceMade(1) = 7 Then
+                        PrintScoreSequence(Players.South, 7)
+                    ElseIf NumSequenceMade(1) = 8 Then
+                        ' With a 32-card deck a suit holds at most 8 ranks, so 8 is the longest
+                        ' run possible.
+                        PrintScoreSequence(Players.South, 8)
+                    End If
+
+
+
+                End If
+                FirstValue = 0
+                SecondValue = 0
+                ' Scanning goes on from the slot after the run's top card, with both link counters
+                ' cleared.
+                count += 1
+            End If
+
+        End While
+
+    End Sub
+
+    Private Sub CheckOtherSequenceN()
+        Dim FirstValue As Short
+        Dim count As Short
+        Dim intNoMoreRuns As Byte = 0
+        Dim intPassValue As Byte = 1
+        Dim intCountCard As Short
+        Dim SecondValue As Short
+
+        ReDim CardsHand(12)
+
+
+        For count = 1 To 32
+
+            If Cards(count).Position = CardPosition.InHandOpponent Then
+
+                CardsHand(intPassValue) = count
+                intPassValue = CType(intPassValue + 1, Byte)
+            End If
+        Next
+
+
+        count = 1
+        While count <> UBound(CardsHand) + 1
+            'pass vlaue just gone thru.
+            intCountCard = CheckNextInRun(Cards(CardsHand(count)).Value, Cards(CardsHand(count)).TheSuit)
+            'First time through count value send up and check is count vlue is nor greater then ubound.
+            'Run through and get value until the run is broken then put forst valkue int passvalue. So that we know where to start thinking about the sequence. 
+            'Then loop thru gain hoiw many has been added to the run the send the count number thru the loop and add one to 
+            'the amount of cards in the seduence. ByVal the end of the run the number will have 2 added. this is for sending back in X.
+            ' X will be = to cardsinrunadded to total number so 2 + 1 =3. Uses will get a take it wont be 1 in 4 Noy one ins sequence 1. so you got to send back 
+            'the addition amount plus one and that will be the sequence that uses got.
+            'First check is next in run then if the call to the function does equal 0 as nothing found. Only need to check is Firstvalue = 0 as 2 has to be
+            'set no matter what, even when run has been found,so that a card that is not in run can be looked for.
+
+            If intCountCard > 0 Then
+
+
+                If FirstValue = 0 Then FirstValue = count
+                count = intCountCard
+                SecondValue = CType(SecondValue + 1, Short)
+
+            Else
+
+                If SecondValue >= 2 Then
+
+
+                    NumSequenceMade(2) = CType(SecondValue + 1, Byte)
+                    TheSeqSuit(2) = Cards(CardsHand(count)).TheSuit
+
+                    If NumSequenceMade(2) = 3 Then
+
+                        PrintScoreSequence(Players.North, 3)
+
+                    ElseIf NumSequenceMade(2) = 4 Then
+
+                        PrintScoreSequence(Players.North, 4)
+                    ElseIf NumSequenceMade(2) = 5 Then
+
+                        PrintScoreSequence(Players.North, 5)
+                    ElseIf NumSequenceMade(2) = 6 Then
+
+                        PrintScoreSequence(Players.North, 6)
+                    ElseIf NumSequenceMade(2) = 7 Then
+
+                        PrintScoreSequence(Players.North, 7)
+                    ElseIf NumSequenceMade(2) = 8 Then
+
+                        PrintScoreSequence(Players.North, 8)
+                    End If
+
+
+
+                End If
+                FirstValue = 0
+                SecondValue = 0
+                count = CType(count + 1, Short)
+            End If
+
+        End While
+
+    End Sub
+
+
+    '''''''''''''''''''''''''''''''''''''''End Quatorze''''''''''''''''''''''''''End Sequence'''''''''''''''
+
+End Class
