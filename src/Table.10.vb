@@ -137,17 +137,14 @@ Partial Public Class Table
         End If
         If CheckPoints Then
             ClickForPointsSouth(cardNumber)
-            FirstTime = True
             Exit Sub
         End If
         If CheckSequence Then
             ClickForSequencePElderFirst(cardNumber)
-            FirstTime = True
             Exit Sub
         End If
         If CheckQuatorze Then
             PlayersTurn = True
-            FirstTime = True
             ClickForQuatorze(cardNumber)
             Exit Sub
 

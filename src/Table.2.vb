@@ -119,9 +119,7 @@ Partial Public Class Table
     End Sub
 
     Private Sub LblDiscarding_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LblDiscarding.Click
-        ' PlayersTurn is cleared before discard selection begins.
         LblDiscarding.Visible = False
-        PlayersTurn = False
         SelectingCardsSouth()
     End Sub
 

@@ -415,8 +415,6 @@ Partial Public Class Table
         If TenCount = 4 Then
             NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Ten
             PrintScoreQuatorze(Players.South, 14)
-            ' Four Tens leave the method here, so no trio is scored when South holds four Tens.
-            Exit Sub
         End If
 
         If ACount = 3 Then

@@ -441,7 +441,7 @@ Partial Public Class Table
         ' Only the first round runs the cut and zeroes the game scores. Later rounds swap the
         ' dealer instead.
         If GameStarted = False Then
-            NumDeals += 1
+            NumDeals = 1
             GameStarted = True
             TSGenInfo.Text = My.Settings.Pname & " click the pack to decide who will deal."
             SetUpCut()
