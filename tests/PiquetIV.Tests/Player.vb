@@ -9,27 +9,34 @@ Imports System.Threading
 ''' test run, and lets a Player answer its waits.
 ''' </summary>
 Friend Module Harness
-    Friend ReadOnly Settings As Global.PiquetIV.My.MySettings = Global.PiquetIV.My.MySettings.Default
+    Friend ReadOnly Property Settings As Global.PiquetIV.My.MySettings
+        Get
+            Return Global.PiquetIV.My.MySettings.Default
+        End Get
+    End Property
+    Private ReadOnly Home As String = IO.Path.Combine(IO.Path.GetTempPath(), "PiquetIV.Tests." & Process.GetCurrentProcess().Id)
 
     Sub New()
-        Dim Home As String = IO.Path.Combine(IO.Path.GetTempPath(), "PiquetIV.Tests." & Process.GetCurrentProcess().Id)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Home)
         Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "asound.conf"))
     End Sub
 
     ''' <summary>
-    ''' Opens a new Table with the default names and the shortest delay, and runs Body on its thread.
+    ''' Opens a new Table on fresh settings with the shortest delay, and runs Body on its thread.
     ''' </summary>
-    Friend Sub Play(Body As Action(Of Table, Player), Optional Seconds As Integer = 240)
+    Friend Sub Play(Body As Action(Of Table, Player), Optional Seconds As Integer = 90)
         Dim Failure As Exception = Nothing
         Dim Worker As New Thread(
             Sub()
                 Dim Form As Table = Nothing
                 Dim Bot As Player = Nothing
                 Try
-                    Settings.Pname = "Robert" : Settings.Nname = "Emily" : Settings.Speed = 1
-                    Settings.NGWP = 0 : Settings.NGWN = 0 : GameStarted = False
+                    If IO.Directory.Exists(Home) Then IO.Directory.Delete(Home, True)
+                    Settings.Reload()
+                    Settings.Speed = 1
+                    GameStarted = False : PlayersTurn = False : ActionCompleted = False : Selecting = False
+                    GettingDealer = False : PlayingTheCards = False : CheckPoints = False : CheckSequence = False : CheckQuatorze = False
                     Form = New Table()
                     Form.Show()
                     Bot = New Player(Form)
@@ -101,6 +108,8 @@ Friend Class Player
     Public Hook As Func(Of String, Boolean)
     Public DealsToClick As Integer
     Public Answer As String = ""
+    ''' <summary>False leaves the program's waits alone, but for Carry On.</summary>
+    Public Plays As Boolean = True
     Public SayYes As Boolean = True
     Friend WithEvents Clock As New Windows.Forms.Timer With {.Interval = 5}
     Private ReadOnly Form As Table
@@ -131,7 +140,7 @@ Friend Class Player
         If ActionCompleted Then Return Nothing
         If Form.BtnCarryOn.Visible Then Return "CarryOn"
         If Form.BtnDealCards.Visible AndAlso DealsToClick > 0 Then Return "Deal"
-        If Not PlayersTurn Then Return Nothing
+        If Not PlayersTurn OrElse Not Plays Then Return Nothing
         If GettingDealer Then Return "Cut"
         If Selecting Then Return "Discard"
         If CheckPoints Then Return "Point"
