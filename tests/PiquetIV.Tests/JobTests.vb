@@ -42,7 +42,7 @@ Public Class JobTests
     <Fact>
     Public Sub DealGivesTwelveCardsEachAndLeavesTheTalon()
         Play(Sub(Form, Bot)
-                 Dim South, North As List(Of Integer), Talon As Integer, TalonText As String = ""
+                 Dim South As List(Of Integer) = Nothing, North As List(Of Integer) = Nothing, Talon As Integer, TalonText As String = ""
                  Bot.Hook = Function(Wait)
                                 If Wait = "Discard" AndAlso South Is Nothing Then
                                     South = Held(CardPosition.InHandPlayer) : North = Held(CardPosition.InHandOpponent)
@@ -61,7 +61,7 @@ Public Class JobTests
     <Fact>
     Public Sub DiscardLetsThePlayerSelectAgainAfterDiscardingNothing()
         Play(Sub(Form, Bot)
-                 Dim Raised, Lowered As Boolean, Gone As New List(Of Integer), TalonBefore, TalonAfter As Integer, HandAfter As List(Of Integer)
+                 Dim Raised, Lowered As Boolean, Gone As New List(Of Integer), TalonBefore, TalonAfter As Integer, HandAfter As List(Of Integer) = Nothing
                  Bot.Hook = Function(Wait)
                                 If Wait <> "Discard" Then Return False
                                 Dim Hand As List(Of Integer) = Held(CardPosition.InHandPlayer)
@@ -207,7 +207,7 @@ Public Class JobTests
     <Fact>
     Public Sub SortLaysTheHandOutByRankOrBySuit()
         Play(Sub(Form, Bot)
-                 Dim ByRank, BySuit, Lefts As List(Of Integer)
+                 Dim ByRank As List(Of Integer) = Nothing, BySuit As List(Of Integer) = Nothing, Lefts As List(Of Integer) = Nothing
                  Bot.Hook = Function(Wait)
                                 If Wait = "Point" AndAlso ByRank Is Nothing Then
                                     Form.TSSortSame.PerformClick()
