@@ -232,6 +232,8 @@ Partial Public Class Table
         ' The delay is read from the saved settings each time the form loads.
         DelayMS = My.Settings.Speed
         TSGenInfo.Text = My.Settings.Pname & " press F2 or use menu to start a new game."
+        ' Mono registers a menu shortcut only when it is set after the item has its menu, so set F2 again.
+        NewGameToolStripMenuItem.ShortcutKeys = Keys.None : NewGameToolStripMenuItem.ShortcutKeys = Keys.F2
     End Sub
     ''' <summary>
     ''' TheScore is a Byte, so only scores from 0 to 255 can be passed in.

@@ -25,7 +25,8 @@ Public Class JobTests
                                 If Wait = "Discard" AndAlso Roles = "" Then Roles = Form.LblPlayerName.Text & "/" & Form.LblNorthName.Text
                                 Return False
                             End Function
-                 Form.NewGameToolStripMenuItem.PerformClick()
+                 Dim F2 As Message = Message.Create(Form.Handle, &H100, New IntPtr(Keys.F2), IntPtr.Zero)
+                 Form.PreProcessMessage(F2)
                  Assert.True(Stacked)
                  Assert.Equal("Round 1 of Six.", Form.LblDealNum.Text)
                  Assert.Equal(If(Dealer = Players.South, "Robert Dealer./Emily Elder.", "Robert Elder./Emily Dealer."), Roles)
