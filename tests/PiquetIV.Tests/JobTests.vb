@@ -43,18 +43,18 @@ Public Class JobTests
     <Fact>
     Public Sub DealGivesTwelveCardsEachAndLeavesTheTalon()
         Play(Sub(Form, Bot)
-                 Dim South As List(Of Integer) = Nothing, North As List(Of Integer) = Nothing, Talon As Integer, TalonText As String = ""
+                 Dim South As List(Of Integer) = Nothing, North As List(Of Integer) = Nothing, Talon, NorthDiscards As Integer, TalonText As String = ""
                  Bot.Hook = Function(Wait)
                                 If Wait = "Discard" AndAlso South Is Nothing Then
                                     South = Held(CardPosition.InHandPlayer) : North = Held(CardPosition.InHandOpponent)
-                                    Talon = Held(CardPosition.Talon).Count : TalonText = Form.LblTalon.Text
+                                    Talon = Held(CardPosition.Talon).Count : NorthDiscards = Held(CardPosition.DiscardedN).Count : TalonText = Form.LblTalon.Text
                                 End If
                                 Return False
                             End Function
                  Form.BtnNewGame.PerformClick()
                  Assert.Equal(12, South.Count)
                  Assert.Equal(12, North.Count)
-                 Assert.Equal(If(Elder = Players.South, 8, 3), Talon)
+                 Assert.Equal(8 - NorthDiscards, Talon)
                  If Elder = Players.South Then Assert.Equal("Talon:-8", TalonText)
              End Sub)
     End Sub
