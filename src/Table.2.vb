@@ -44,7 +44,7 @@ Partial Public Class Table
         ' before dealing.
         If GameStarted Then
             Dim TheMessageStr As String = My.Settings.Pname & " you are in the middle of a game, are you sure you really wish to start a new game?."
-            Dim ConfirmResult As Integer = MessageBox.Show(TheMessageStr, "Confirm New Game.", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button3)
+            Dim ConfirmResult As Integer = MessageBox.Show(TheMessageStr, "Confirm New Game.", MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             If ConfirmResult = Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
@@ -66,6 +66,7 @@ Partial Public Class Table
         Dim lgBrush As LinearGradientBrush = New LinearGradientBrush(New Point(0, 0), _
             New Point(Me.Width, 5), Color.DarkGreen, Color.DarkSeaGreen)
         g.FillRectangle(lgBrush, Me.ClientRectangle)
+        lgBrush.Dispose()
 
     End Sub
 

@@ -239,10 +239,10 @@ Partial Public Class Table
                     End If
                     temp1 = temp1 + 1
 
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Diamonds Then mintemp1 = NumSequenceMade(Players.North)
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Clubs Then mintemp2 = NumSequenceMade(Players.North)
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Hearts Then mintemp3 = NumSequenceMade(Players.North)
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Spades Then mintemp4 = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Diamonds And NumSequenceMade(Players.North) > mintemp1 Then mintemp1 = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Clubs And NumSequenceMade(Players.North) > mintemp2 Then mintemp2 = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Hearts And NumSequenceMade(Players.North) > mintemp3 Then mintemp3 = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Spades And NumSequenceMade(Players.North) > mintemp4 Then mintemp4 = NumSequenceMade(Players.North)
 
                     If mintemp1 > 0 Then
                         If mintemp1 > mintemp2 And mintemp1 > mintemp3 And mintemp1 > mintemp4 Then
@@ -269,10 +269,13 @@ Partial Public Class Table
                         End If
                     End If
 
-                    ' nosh is the index where the run stopped, so this card is taken as the top
-                    ' card of the run and sets both the high card and the suit.
-                    HighestCardSequence(Players.North) = Cards(CardsHand(nosh)).Value
-                    TheSeqSuit(Players.North) = Cards(CardsHand(nosh)).TheSuit
+                    ' nosh is the index where the run stopped, so this card is the top card of the
+                    ' run. It sets the high card and the suit when this run is the one chosen above,
+                    ' or equals it in length with a higher top card.
+                    If NumSequenceMade(Players.North) = tempcardHigh + 1 And (TheSeqSuit(Players.North) = Cards(CardsHand(nosh)).TheSuit Or Cards(CardsHand(nosh)).Value > HighestCardSequence(Players.North)) Then
+                        HighestCardSequence(Players.North) = Cards(CardsHand(nosh)).Value
+                        TheSeqSuit(Players.North) = Cards(CardsHand(nosh)).TheSuit
+                    End If
                 End If
                 tempcardLow = 0 : tempcardHigh = 0
                 nosh = nosh + 1

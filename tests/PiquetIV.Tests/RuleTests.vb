@@ -72,6 +72,13 @@ Public Class RuleTests
                  Run(Form, "CheckWinnerSequence")
                  Assert.EndsWith("Sequence value same - No score." & vbCrLf, Bot.Log())
                  Assert.False(SeqToBeMade(1) Or SeqToBeMade(2))
+
+                 ' The longest run keeps its length, high card and suit over a shorter run in the same suit and one in a later suit.
+                 Give(South, {C(Ranks.Seven, Suits.Diamonds), C(Ranks.Eight, Suits.Diamonds), C(Ranks.Nine, Suits.Diamonds), C(Ranks.Ten, Suits.Diamonds),
+                              C(Ranks.Queen, Suits.Diamonds), C(Ranks.King, Suits.Diamonds), C(Ranks.Ace, Suits.Diamonds),
+                              C(Ranks.Seven, Suits.Spades), C(Ranks.Eight, Suits.Spades), C(Ranks.Nine, Suits.Spades)})
+                 Run(Form, "CheckSequenceNorth")
+                 Assert.Equal({4, Ranks.Ten, Suits.Diamonds}, {CInt(NumSequenceMade(2)), CInt(HighestCardSequence(2)), CInt(TheSeqSuit(2))})
              End Sub)
     End Sub
 
