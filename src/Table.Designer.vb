@@ -65,7 +65,7 @@ Partial Public Class Table
         Me.BtnDealCards = New System.Windows.Forms.Button()
         Me.BtnNewGame = New System.Windows.Forms.Button()
         Me.BtnDeclare = New System.Windows.Forms.Button()
-        Me.LblDiscarding = New System.Windows.Forms.Button()
+        Me.BtnDiscard = New System.Windows.Forms.Button()
         Me.BtnPass = New System.Windows.Forms.Button()
         Me.LblNorthName = New System.Windows.Forms.Label()
         Me.LblPlayerName = New System.Windows.Forms.Label()
@@ -240,13 +240,13 @@ Partial Public Class Table
         Me.ToolTip1.SetToolTip(Me.BtnDeclare, resources.GetString("BtnDeclare.ToolTip"))
         Me.BtnDeclare.UseVisualStyleBackColor = False
         '
-        'LblDiscarding
+        'BtnDiscard
         '
-        Me.LblDiscarding.BackColor = System.Drawing.Color.LawnGreen
-        resources.ApplyResources(Me.LblDiscarding, "LblDiscarding")
-        Me.LblDiscarding.Name = "LblDiscarding"
-        Me.ToolTip1.SetToolTip(Me.LblDiscarding, resources.GetString("LblDiscarding.ToolTip"))
-        Me.LblDiscarding.UseVisualStyleBackColor = False
+        Me.BtnDiscard.BackColor = System.Drawing.Color.LawnGreen
+        resources.ApplyResources(Me.BtnDiscard, "BtnDiscard")
+        Me.BtnDiscard.Name = "BtnDiscard"
+        Me.ToolTip1.SetToolTip(Me.BtnDiscard, resources.GetString("BtnDiscard.ToolTip"))
+        Me.BtnDiscard.UseVisualStyleBackColor = False
         '
         'BtnPass
         '
@@ -327,7 +327,7 @@ Partial Public Class Table
         Me.Controls.Add(Me.StatusArea)
         Me.Controls.Add(Me.MenuStrip1)
         Me.Controls.Add(Me.StatusStrip1)
-        Me.Controls.Add(Me.LblDiscarding)
+        Me.Controls.Add(Me.BtnDiscard)
         Me.DoubleBuffered = True
         Me.HelpButton = True
         Me.Name = "Table"
@@ -358,10 +358,7 @@ Partial Public Class Table
     Friend WithEvents LblTalon As System.Windows.Forms.Label
     Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
     Friend WithEvents BtnCarryOn As System.Windows.Forms.Button
-    ''' <summary>
-    ''' Declared and created as a Button despite the Lbl prefix.
-    ''' </summary>
-    Friend WithEvents LblDiscarding As System.Windows.Forms.Button
+    Friend WithEvents BtnDiscard As System.Windows.Forms.Button
     Friend WithEvents BtnPass As System.Windows.Forms.Button
     Friend WithEvents LblDealNum As System.Windows.Forms.Label
     Friend WithEvents BtnDealCards As System.Windows.Forms.Button

@@ -119,8 +119,8 @@ Partial Public Class Table
         End If
     End Sub
 
-    Private Sub LblDiscarding_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LblDiscarding.Click
-        LblDiscarding.Visible = False
+    Private Sub BtnDiscard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnDiscard.Click
+        BtnDiscard.Visible = False
         SelectingCardsSouth()
     End Sub
 

@@ -143,8 +143,8 @@ Partial Public Class Table
         'Deals with the player selecting a card to discard
         'Changes the position of the card, but doesn't change the YCordinate. Does remove card from selection and checks selection legal.
         Dim NumSelected As Short = 0
-        LblDiscarding.Visible = True
-        LblDiscarding.BringToFront()
+        BtnDiscard.Visible = True
+        BtnDiscard.BringToFront()
         Cards(TheCard).Position = CardPosition.DiscardedP 'We change its position.
         TheCards(TheCard).Top -= 25 'Move the card upwards so it shows that it LooksLike
         For XX As Short = 1 To 32

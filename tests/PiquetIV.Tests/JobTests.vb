@@ -70,11 +70,11 @@ Public Class JobTests
                                 Raised = TheCards(Hand(0)).Top = 465 AndAlso Held(CardPosition.DiscardedP).Count = 2
                                 Form.TSDeselect.PerformClick()
                                 Lowered = TheCards(Hand(0)).Top = 490 AndAlso Held(CardPosition.DiscardedP).Count = 0
-                                Form.LblDiscarding.PerformClick()
+                                Form.BtnDiscard.PerformClick()
                                 Gone.AddRange({Hand(2), Hand(3)})
                                 ClickCard(Hand(2)) : ClickCard(Hand(3))
                                 TalonBefore = NumTalon
-                                Form.LblDiscarding.PerformClick()
+                                Form.BtnDiscard.PerformClick()
                                 TalonAfter = NumTalon : HandAfter = Held(CardPosition.InHandPlayer)
                                 Return True
                             End Function

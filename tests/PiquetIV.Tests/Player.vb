@@ -171,7 +171,7 @@ Friend Class Player
             Case "Cut" : ClickCard(32)
             Case "Discard"
                 ClickCard(Hand(0))
-                Form.LblDiscarding.PerformClick()
+                Form.BtnDiscard.PerformClick()
             Case "Point"
                 For Each c As Integer In Hand.Where(Function(h) Cards(h).TheSuit = Cards(Hand(0)).TheSuit)
                     ClickCard(c)
