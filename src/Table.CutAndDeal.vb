@@ -424,8 +424,8 @@ Partial Public Class Table
         CheckPoints = False
         CheckSequence = False
         CheckQuatorze = False
-        NumPointsMade(1) = 0
-        NumPointsMade(2) = 0
+        NumPointsMade(Players.South) = 0
+        NumPointsMade(Players.North) = 0
         PlayingTheCards = False
         FirstPlayer = Players.NoPlayer
         FirstCardPlayed = 0
@@ -453,8 +453,8 @@ Partial Public Class Table
                 TheCards(I).Image = My.Resources.Back
             Next I
             LblDealNum.Text = "Round " & NumDeals & " of Six."
-            GameScores(1) = 0
-            GameScores(2) = 0
+            GameScores(Players.South) = 0
+            GameScores(Players.North) = 0
             ' These labels read Dealer as it stands once the cut has finished.
             If Dealer = Players.South Then
                 LblPlayerName.Text = My.Settings.Pname & " Dealer."
@@ -466,8 +466,8 @@ Partial Public Class Table
             Else
                 LblNorthName.Text = My.Settings.Nname & " Elder."
             End If
-            LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(1)
-            LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(2)
+            LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(Players.South)
+            LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(Players.North)
             TSGenInfo.Text = My.Settings.Pname & " The cards are being dealt"
             ActualDeal(Dealer)
         Else

@@ -95,7 +95,7 @@ Partial Public Class Table
         ' own, and each one releases the wait.
         If CheckQuatorze Then
             CheckQuatorze = False
-            NumQuatorzeMade(1) = 0
+            NumQuatorzeMade(Players.South) = 0
             ActionCompleted = True
             BtnPass.Visible = False
             BtnDeclare.Visible = False
@@ -103,7 +103,7 @@ Partial Public Class Table
         End If
         If CheckPoints Then
             CheckPoints = False
-            NumPointsMade(1) = 0
+            NumPointsMade(Players.South) = 0
             ActionCompleted = True
             BtnPass.Visible = False
             BtnDeclare.Visible = False
@@ -111,7 +111,7 @@ Partial Public Class Table
         End If
         If CheckSequence Then
             CheckSequence = False
-            NumSequenceMade(1) = 0
+            NumSequenceMade(Players.South) = 0
             ActionCompleted = True
             BtnPass.Visible = False
             BtnDeclare.Visible = False
@@ -160,7 +160,7 @@ Partial Public Class Table
         ' the Check flag and ActionCompleted unchanged, so the declaration wait goes on and the
         ' player can keep clicking cards.
         If CheckQuatorze Then
-            If NumQuatorzeMade(1) < 3 Then
+            If NumQuatorzeMade(Players.South) < 3 Then
                 MessageBox.Show(My.Settings.Pname & " you must click a minimum of three cards or click DeSelect button and then Pass button", _
                                 "Not enough cards clicked", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Exit Sub
@@ -170,7 +170,7 @@ Partial Public Class Table
         End If
 
         If CheckSequence Then
-            If NumSequenceMade(1) < 3 Then
+            If NumSequenceMade(Players.South) < 3 Then
                 MessageBox.Show(My.Settings.Pname & " you must click a minimum of three cards or click DeSelect button and then Pass button", _
                                 "Not enough cards clicked", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                 Exit Sub
@@ -223,11 +223,11 @@ Partial Public Class Table
         LblNorthName.Text = My.Settings.Nname
         LblPlayerName.Text = My.Settings.Pname
         Me.BringToFront()
-        GameScores(1) = 0
-        GameScores(2) = 0
+        GameScores(Players.South) = 0
+        GameScores(Players.North) = 0
 
-        LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(1)
-        LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(2)
+        LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(Players.South)
+        LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(Players.North)
 
         StatusArea.Clear()
         ' The delay is read from the saved settings each time the form loads.
@@ -243,61 +243,60 @@ Partial Public Class Table
         'print the number of cards in the sequence and the suit
         Select Case Who
             Case Players.South
-                ' Index 1 is the player (South) and index 2 is North, here and in GameScores. A
-                ' suit of NoSuit prints nothing but still adds the score.
-                If TheSeqSuit(1) = Suits.Diamonds Then
+                ' A suit of NoSuit prints nothing but still adds the score.
+                If TheSeqSuit(Players.South) = Suits.Diamonds Then
                     UpdateStatus(My.Settings.Pname & " Score Seq. " & TheScore & " Diamonds.", 1)
                 End If
-                If TheSeqSuit(1) = Suits.Clubs Then
+                If TheSeqSuit(Players.South) = Suits.Clubs Then
                     UpdateStatus(My.Settings.Pname & " Score Seq. " & TheScore & " Clubs.", 1)
                 End If
-                If TheSeqSuit(1) = Suits.Hearts Then
+                If TheSeqSuit(Players.South) = Suits.Hearts Then
                     UpdateStatus(My.Settings.Pname & " Score Seq. " & TheScore & " Hearts.", 1)
                 End If
-                If TheSeqSuit(1) = Suits.Spades Then
+                If TheSeqSuit(Players.South) = Suits.Spades Then
                     UpdateStatus(My.Settings.Pname & " Score Seq. " & TheScore & " Spades.", 1)
                 End If
-                GameScores(1) += TheScore
-                LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(1)
+                GameScores(Players.South) += TheScore
+                LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(Players.South)
             Case Players.North
-                If TheSeqSuit(2) = Suits.Diamonds Then
+                If TheSeqSuit(Players.North) = Suits.Diamonds Then
                     UpdateStatus(My.Settings.Nname & " Score Seq. " & TheScore & " Diamonds.", 1)
                 End If
-                If TheSeqSuit(2) = Suits.Clubs Then
+                If TheSeqSuit(Players.North) = Suits.Clubs Then
                     UpdateStatus(My.Settings.Nname & " Score Seq. " & TheScore & " Clubs.", 1)
                 End If
-                If TheSeqSuit(2) = Suits.Hearts Then
+                If TheSeqSuit(Players.North) = Suits.Hearts Then
                     UpdateStatus(My.Settings.Nname & " Score Seq. " & TheScore & " Hearts.", 1)
                 End If
-                If TheSeqSuit(2) = Suits.Spades Then
+                If TheSeqSuit(Players.North) = Suits.Spades Then
                     UpdateStatus(My.Settings.Nname & " Score Seq. " & TheScore & " Spades.", 1)
                 End If
-                GameScores(2) += TheScore
-                LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(2)
+                GameScores(Players.North) += TheScore
+                LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(Players.North)
         End Select
     End Sub
     Private Sub PrintScoreCardsPlayed(ByVal Who As Players, ByVal TheScore As Byte)
         Select Case Who
             Case Players.South
                 UpdateStatus(My.Settings.Pname & " scores " & TheScore & " cards played.", 1)
-                GameScores(1) += TheScore
-                LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(1)
+                GameScores(Players.South) += TheScore
+                LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(Players.South)
             Case Players.North
                 UpdateStatus(My.Settings.Nname & " scores " & TheScore & " cards played.", 1)
-                GameScores(2) += TheScore
-                LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(2)
+                GameScores(Players.North) += TheScore
+                LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(Players.North)
         End Select
     End Sub
     Private Sub PrintScoresPoints(ByVal Who As Players, ByVal TheScore As Short)
         Select Case Who
             Case Players.South
-                UpdateStatus(My.Settings.Pname & " Scores " & TheScore & " Point " & NumPointsMade(1), 1)
-                GameScores(1) += TheScore
-                LblPscore.Text = My.Settings.Pname & " Score: " & GameScores(1)
+                UpdateStatus(My.Settings.Pname & " Scores " & TheScore & " Point " & NumPointsMade(Players.South), 1)
+                GameScores(Players.South) += TheScore
+                LblPscore.Text = My.Settings.Pname & " Score: " & GameScores(Players.South)
             Case Players.North
-                UpdateStatus(My.Settings.Nname & " Scores " & TheScore & " Point " & NumPointsMade(2), 1)
-                GameScores(2) += TheScore
-                LblNscore.Text = My.Settings.Nname & " Score: " & GameScores(2)
+                UpdateStatus(My.Settings.Nname & " Scores " & TheScore & " Point " & NumPointsMade(Players.North), 1)
+                GameScores(Players.North) += TheScore
+                LblNscore.Text = My.Settings.Nname & " Score: " & GameScores(Players.North)
         End Select
     End Sub
     ''' <summary>
@@ -371,8 +370,8 @@ Partial Public Class Table
                 If TheScore = 14 Then
                     UpdateStatus(My.Settings.Pname & " Scores " & TheScore & " Quatorze", 1)
                 End If
-                GameScores(1) += TheScore
-                LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(1)
+                GameScores(Players.South) += TheScore
+                LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(Players.South)
             Case Players.North
                 If TheScore = 3 Then
                     UpdateStatus(My.Settings.Nname & " Scores " & TheScore & " Trio.", 1)
@@ -380,8 +379,8 @@ Partial Public Class Table
                 If TheScore = 14 Then
                     UpdateStatus(My.Settings.Nname & " Scores " & TheScore & " Quatorze", 1)
                 End If
-                GameScores(2) += TheScore
-                LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(2)
+                GameScores(Players.North) += TheScore
+                LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(Players.North)
         End Select
     End Sub
     ''' <summary>
@@ -405,9 +404,9 @@ Partial Public Class Table
     ''' </summary>
     Private Sub DeselectingCardsPoints()
         FirstTime = True
-        CardPipValues(1) = 0  'reset this to zero as well
-        NumPointsMade(1) = 0
-        TheSeqSuit(1) = Suits.NoSuit
+        CardPipValues(Players.South) = 0  'reset this to zero as well
+        NumPointsMade(Players.South) = 0
+        TheSeqSuit(Players.South) = Suits.NoSuit
         SortSouthSuits()
     End Sub
     ''' <summary>

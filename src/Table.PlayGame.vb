@@ -9,15 +9,15 @@ Partial Public Class Table
 
         'Cart Blanche Check
         If CheckCartBlanche(Players.South) = True Then
-            GameScores(1) += 10
-            LblPscore.Text = My.Settings.Pname & " Game Score: " & CStr(GameScores(1))
+            GameScores(Players.South) += 10
+            LblPscore.Text = My.Settings.Pname & " Game Score: " & CStr(GameScores(Players.South))
             UpdateStatus(My.Settings.Pname & " Scores 10 for Cart Blanche.", 1)
             MessageBox.Show(My.Settings.Pname & " you score 10 points for Carte Blanche, meaning you have no picture cards dealt to your hand.", "Card Blanche", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         End If
 
         If CheckCartBlanche(Players.North) = True Then
-            GameScores(2) += 10
-            LblNscore.Text = My.Settings.Nname & " Game Score: " & CStr(GameScores(2))
+            GameScores(Players.North) += 10
+            LblNscore.Text = My.Settings.Nname & " Game Score: " & CStr(GameScores(Players.North))
             UpdateStatus(My.Settings.Nname & " Scores 10 for Cart Blanche.", 1)
             MessageBox.Show(My.Settings.Nname & " scores 10 points for Carte Blanche, meaning there are no picture cards dealt to hand.", "Card Blanche", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         End If

@@ -5,25 +5,24 @@ Partial Public Class Table
 #Region "Points and Quatorze"
     ''' <summary>
     ''' Counts North's cards in the suit FindLongestSuit returns, using cards whose position is
-    ''' InHandOpponent. Index 2 holds North and index 1 holds South in every points and quatorze
-    ''' array. Five hearts give NumPointsMade(2) = 5.
+    ''' InHandOpponent. Five hearts give NumPointsMade(Players.North) = 5.
     ''' </summary>
     Private Sub GetThePointsNorthTwo()
 
-        NumPointsMade(2) = 0
+        NumPointsMade(Players.North) = 0
 
         Dim TheSuit As Suits = FindLongestSuit(Players.North)
         Dim CardCount As Short
 
         ' TheSuit holds one value, so at most one of the four blocks runs. Any other value leaves
-        ' the count at 0 and SuitPoints(2) unchanged.
+        ' the count at 0 and SuitPoints(Players.North) unchanged.
         If TheSuit = Suits.Diamonds Then
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Diamonds Then
-                    NumPointsMade(2) += 1
-                    SuitPoints(2) = Suits.Diamonds
-                    CardPipValues(2) += Cards(CardCount).CardCount
+                    NumPointsMade(Players.North) += 1
+                    SuitPoints(Players.North) = Suits.Diamonds
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
                 End If
             Next
         End If
@@ -32,9 +31,9 @@ Partial Public Class Table
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Clubs Then
-                    NumPointsMade(2) += 1
-                    CardPipValues(2) += Cards(CardCount).CardCount
-                    SuitPoints(2) = Suits.Clubs
+                    NumPointsMade(Players.North) += 1
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
+                    SuitPoints(Players.North) = Suits.Clubs
                 End If
             Next
         End If
@@ -43,9 +42,9 @@ Partial Public Class Table
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Hearts Then
-                    NumPointsMade(2) += 1
-                    CardPipValues(2) += Cards(CardCount).CardCount
-                    SuitPoints(2) = Suits.Hearts
+                    NumPointsMade(Players.North) += 1
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
+                    SuitPoints(Players.North) = Suits.Hearts
                 End If
             Next
         End If
@@ -54,14 +53,14 @@ Partial Public Class Table
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Spades Then
-                    NumPointsMade(2) += 1
-                    CardPipValues(2) += Cards(CardCount).CardCount
-                    SuitPoints(2) = Suits.Spades
+                    NumPointsMade(Players.North) += 1
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
+                    SuitPoints(Players.North) = Suits.Spades
                 End If
             Next
         End If
 
-        PrintScoresPoints(Players.North, NumPointsMade(2))
+        PrintScoresPoints(Players.North, NumPointsMade(Players.North))
 
 
     End Sub
@@ -70,7 +69,7 @@ Partial Public Class Table
     ''' when North is elder.
     ''' </summary>
     Private Sub GetThePointsNorth()
-        NumPointsMade(2) = 0
+        NumPointsMade(Players.North) = 0
 
         Dim TheSuit As Suits = FindLongestSuit(Players.North)
         Dim CardCount As Short
@@ -79,9 +78,9 @@ Partial Public Class Table
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Diamonds Then
-                    NumPointsMade(2) += 1
-                    SuitPoints(2) = Suits.Diamonds
-                    CardPipValues(2) += Cards(CardCount).CardCount
+                    NumPointsMade(Players.North) += 1
+                    SuitPoints(Players.North) = Suits.Diamonds
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
                 End If
             Next
         End If
@@ -90,9 +89,9 @@ Partial Public Class Table
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Clubs Then
-                    NumPointsMade(2) += 1
-                    CardPipValues(2) += Cards(CardCount).CardCount
-                    SuitPoints(2) = Suits.Clubs
+                    NumPointsMade(Players.North) += 1
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
+                    SuitPoints(Players.North) = Suits.Clubs
                 End If
             Next
         End If
@@ -101,9 +100,9 @@ Partial Public Class Table
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Hearts Then
-                    NumPointsMade(2) += 1
-                    CardPipValues(2) += Cards(CardCount).CardCount
-                    SuitPoints(2) = Suits.Hearts
+                    NumPointsMade(Players.North) += 1
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
+                    SuitPoints(Players.North) = Suits.Hearts
                 End If
             Next
         End If
@@ -112,68 +111,68 @@ Partial Public Class Table
             For CardCount = 1 To 32
                 If Cards(CardCount).Position = CardPosition.InHandOpponent AndAlso _
                     Cards(CardCount).TheSuit = Suits.Spades Then
-                    NumPointsMade(2) += 1
-                    CardPipValues(2) += Cards(CardCount).CardCount
-                    SuitPoints(2) = Suits.Spades
+                    NumPointsMade(Players.North) += 1
+                    CardPipValues(Players.North) += Cards(CardCount).CardCount
+                    SuitPoints(Players.North) = Suits.Spades
                 End If
             Next
         End If
 
         If Elder = Players.North Then
-            UpdateStatus(My.Settings.Nname & " Point: " & NumPointsMade(2), 1)
+            UpdateStatus(My.Settings.Nname & " Point: " & NumPointsMade(Players.North), 1)
         End If
     End Sub
 
     ''' <summary>
     ''' The card count decides first, and pips are compared only when counts are equal. For example,
-    ''' counts 5 and 5 with pips 48 against 45 give index 1 the higher total. A full tie scores
+    ''' counts 5 and 5 with pips 48 against 45 give South the higher total. A full tie scores
     ''' nobody and leaves PointToBeMade as it was.
     ''' </summary>
     Private Sub CheckWinnerPoints()
 
         ' With North elder, a North win scores at once, but a South win only sets
-        ' PointToBeMade(1), so no score is printed for South here.
+        ' PointToBeMade(Players.South), so no score is printed for South here.
         If Elder = Players.North Then
-            If NumPointsMade(1) > NumPointsMade(2) Then
-                UpdateStatus(My.Settings.Pname & " NOT GOOD " & NumPointsMade(1), 1)
-                PointToBeMade(1) = True : PointToBeMade(2) = False
-            ElseIf NumPointsMade(1) < NumPointsMade(2) Then
+            If NumPointsMade(Players.South) > NumPointsMade(Players.North) Then
+                UpdateStatus(My.Settings.Pname & " NOT GOOD " & NumPointsMade(Players.South), 1)
+                PointToBeMade(Players.South) = True : PointToBeMade(Players.North) = False
+            ElseIf NumPointsMade(Players.South) < NumPointsMade(Players.North) Then
                 UpdateStatus(My.Settings.Pname & " GOOD.", 1)
-                PrintScoresPoints(Players.North, NumPointsMade(2))
-            ElseIf NumPointsMade(1) = NumPointsMade(2) Then
+                PrintScoresPoints(Players.North, NumPointsMade(Players.North))
+            ElseIf NumPointsMade(Players.South) = NumPointsMade(Players.North) Then
                 UpdateStatus(My.Settings.Pname & " Point EQUAL.", 1)
-                UpdateStatus(My.Settings.Nname & " Responds  Pips " & CardPipValues(2), 1)
-                If CardPipValues(1) > CardPipValues(2) Then
-                    UpdateStatus(My.Settings.Pname & " NOT GOOD. Pips  " & CardPipValues(1), 1)
-                    PointToBeMade(1) = True : PointToBeMade(2) = False
-                ElseIf CardPipValues(1) < CardPipValues(2) Then
+                UpdateStatus(My.Settings.Nname & " Responds  Pips " & CardPipValues(Players.North), 1)
+                If CardPipValues(Players.South) > CardPipValues(Players.North) Then
+                    UpdateStatus(My.Settings.Pname & " NOT GOOD. Pips  " & CardPipValues(Players.South), 1)
+                    PointToBeMade(Players.South) = True : PointToBeMade(Players.North) = False
+                ElseIf CardPipValues(Players.South) < CardPipValues(Players.North) Then
                     UpdateStatus(My.Settings.Pname & " Point GOOD.", 1)
-                    PrintScoresPoints(Players.North, NumPointsMade(2))
-                ElseIf CardPipValues(1) = CardPipValues(2) Then
+                    PrintScoresPoints(Players.North, NumPointsMade(Players.North))
+                ElseIf CardPipValues(Players.South) = CardPipValues(Players.North) Then
                     UpdateStatus(" Points equal, nobody scores.", 1)
                 End If
             End If
         Else
-            ' With South elder the roles swap, and a North win only sets PointToBeMade(2).
-            UpdateStatus(My.Settings.Pname & " Point of " & NumPointsMade(1), 1)
-            If NumPointsMade(2) > NumPointsMade(1) Then
-                UpdateStatus(My.Settings.Nname & " NOT GOOD. " & NumPointsMade(2), 1)
-                PointToBeMade(2) = True : PointToBeMade(1) = False
-            ElseIf NumPointsMade(2) < NumPointsMade(1) Then
+            ' With South elder the roles swap, and a North win only sets PointToBeMade(Players.North).
+            UpdateStatus(My.Settings.Pname & " Point of " & NumPointsMade(Players.South), 1)
+            If NumPointsMade(Players.North) > NumPointsMade(Players.South) Then
+                UpdateStatus(My.Settings.Nname & " NOT GOOD. " & NumPointsMade(Players.North), 1)
+                PointToBeMade(Players.North) = True : PointToBeMade(Players.South) = False
+            ElseIf NumPointsMade(Players.North) < NumPointsMade(Players.South) Then
                 UpdateStatus(My.Settings.Nname & " GOOD.", 1)
-                PrintScoresPoints(Players.South, NumPointsMade(1))
-            ElseIf NumPointsMade(1) = NumPointsMade(2) Then
+                PrintScoresPoints(Players.South, NumPointsMade(Players.South))
+            ElseIf NumPointsMade(Players.South) = NumPointsMade(Players.North) Then
                 UpdateStatus(My.Settings.Nname & " EQUAL.", 1)
-                UpdateStatus(My.Settings.Pname & " Pip value " & CardPipValues(1), 1)
+                UpdateStatus(My.Settings.Pname & " Pip value " & CardPipValues(Players.South), 1)
                 PauseIt()
 
-                If CardPipValues(2) > CardPipValues(1) Then
-                    UpdateStatus(My.Settings.Nname & "NOT GOOD " & CardPipValues(2), 1)
-                    PointToBeMade(2) = True : PointToBeMade(1) = False
-                ElseIf CardPipValues(2) < CardPipValues(1) Then
+                If CardPipValues(Players.North) > CardPipValues(Players.South) Then
+                    UpdateStatus(My.Settings.Nname & "NOT GOOD " & CardPipValues(Players.North), 1)
+                    PointToBeMade(Players.North) = True : PointToBeMade(Players.South) = False
+                ElseIf CardPipValues(Players.North) < CardPipValues(Players.South) Then
                     UpdateStatus(My.Settings.Nname & " GOOD.", 1)
-                    PrintScoresPoints(Players.South, NumPointsMade(1))
-                ElseIf CardPipValues(1) = CardPipValues(2) Then
+                    PrintScoresPoints(Players.South, NumPointsMade(Players.South))
+                ElseIf CardPipValues(Players.South) = CardPipValues(Players.North) Then
                     UpdateStatus(" Points equal, nobodyscores.", 1)
                 End If
             End If
@@ -196,13 +195,13 @@ Partial Public Class Table
         ' Callers set FirstTime to True before each selection phase. Without that, the suit from
         ' the previous selection would still apply.
         If FirstTime Then
-            SuitPoints(1) = Cards(TheCard).TheSuit
+            SuitPoints(Players.South) = Cards(TheCard).TheSuit
             FirstTime = False
         End If
 
         ' A card of another suit adds nothing to the count or the pips. The player must pick the
         ' right suit or de-select.
-        If Cards(TheCard).TheSuit <> SuitPoints(1) Then
+        If Cards(TheCard).TheSuit <> SuitPoints(Players.South) Then
 
             YesNo = MessageBox.Show(My.Settings.Pname & " this card is not same suit. Click De-select to start again or card right suit.", "Wrong Suit", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Hand, _
@@ -213,14 +212,14 @@ Partial Public Class Table
         TheCards(TheCard).Padding = New Padding(2, 2, 2, 2)
         TheCards(TheCard).BorderStyle = BorderStyle.FixedSingle
         TheCards(TheCard).BackColor = Color.Blue
-        SuitPoints(1) = Cards(TheCard).TheSuit
-        CardPipValues(1) += Cards(TheCard).CardCount
+        SuitPoints(Players.South) = Cards(TheCard).TheSuit
+        CardPipValues(Players.South) += Cards(TheCard).CardCount
         ' Raising the card by 10 pixels shows it as selected.
         TheCards(TheCard).Top -= 10
-        NumPointsMade(1) += 1
+        NumPointsMade(Players.South) += 1
 
         ' The button shows the running count, so after three cards it reads "Point 3".
-        BtnDeclare.Text = "Point " & NumPointsMade(1)
+        BtnDeclare.Text = "Point " & NumPointsMade(Players.South)
         BtnDeclare.Visible = True
         BtnDeclare.BringToFront()
 
@@ -254,12 +253,12 @@ Partial Public Class Table
         PlayersTurn = False
 
         ' A count of 0 is reported as a pass. Only 3 and 4 are named, so 1 or 2 gets no message.
-        If NumQuatorzeMade(1) = 0 Then
+        If NumQuatorzeMade(Players.South) = 0 Then
             UpdateStatus(My.Settings.Pname & " PASS.", 1)
         End If
-        If NumQuatorzeMade(1) = 3 Then
+        If NumQuatorzeMade(Players.South) = 3 Then
             UpdateStatus(My.Settings.Pname & " Trio.", 1)
-        ElseIf NumQuatorzeMade(1) = 4 Then
+        ElseIf NumQuatorzeMade(Players.South) = 4 Then
             UpdateStatus(My.Settings.Pname & " Quatorze.", 1)
         End If
 
@@ -296,7 +295,7 @@ Partial Public Class Table
 
 
     Private Sub CheckQuatorzePlayerOne()
-        NumQuatorzeMade(1) = 0
+        NumQuatorzeMade(Players.South) = 0
 
         ' These Byte counters start at 0 on each call. A 32-card deck holds at most four of each
         ' rank.
@@ -323,43 +322,43 @@ Partial Public Class Table
         ' The quatorze checks all come before the trio checks, so four of any rank outranks three
         ' of a higher one. Three Aces with four Jacks records a Jack quatorze.
         If ACount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Ace
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Ace
             ' Ace and King quatorzes are announced only when South is elder, while the lower sets
             ' are always announced.
             If Elder = Players.South Then
                 UpdateStatus(My.Settings.Pname & " Quatorze(4) Ace.", 1)
             End If
         ElseIf KCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.King
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.King
             If Elder = Players.South Then
                 UpdateStatus(My.Settings.Pname & " Quatorze(4) King.", 1)
             End If
         ElseIf QCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Queen
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Queen
             UpdateStatus(My.Settings.Pname & " Quatorze(4) Queen.", 1)
         ElseIf JCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Jack
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Jack
             UpdateStatus(My.Settings.Pname & " Quatorze(4) Jack.", 1)
         ElseIf TenCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Ten
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Ten
             UpdateStatus(My.Settings.Pname & " Quatorze(4) Ten.", 1)
         ElseIf ACount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Ace
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Ace
             UpdateStatus(My.Settings.Pname & " Trio(3) Ace.", 1)
         ElseIf KCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.King
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.King
             UpdateStatus(My.Settings.Pname & " Trio(3) King.", 1)
         ElseIf QCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Queen
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Queen
             UpdateStatus(My.Settings.Pname & " Trio(3) Queen.", 1)
         ElseIf JCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Jack
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Jack
             UpdateStatus(My.Settings.Pname & " Trio(3) Jack.", 1)
         ElseIf TenCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Ten
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Ten
             UpdateStatus(My.Settings.Pname & " trio(3) Ten.", 1)
         Else
-            NumQuatorzeMade(1) = 0 : ValQuatorze(1) = Ranks.NoRank
+            NumQuatorzeMade(Players.South) = 0 : ValQuatorze(Players.South) = Ranks.NoRank
         End If
 
     End Sub
@@ -370,7 +369,7 @@ Partial Public Class Table
     ''' for 17 in all.
     ''' </summary>
     Private Sub CheckQuatorzePlayerTwo()
-        NumQuatorzeMade(1) = 0
+        NumQuatorzeMade(Players.South) = 0
 
         Dim ACount As Byte = 0
         Dim JCount As Byte = 0
@@ -397,48 +396,48 @@ Partial Public Class Table
 
 
         If ACount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Ace
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Ace
             PrintScoreQuatorze(Players.South, 14)
         End If
         If KCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.King
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.King
             PrintScoreQuatorze(Players.South, 14)
         End If
         If QCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Queen
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Queen
             PrintScoreQuatorze(Players.South, 14)
         End If
         If JCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Jack
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Jack
             PrintScoreQuatorze(Players.South, 14)
         End If
         If TenCount = 4 Then
-            NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Ten
+            NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Ten
             PrintScoreQuatorze(Players.South, 14)
         End If
 
         If ACount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Ace
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Ace
             PrintScoreQuatorze(Players.South, 3)
         End If
         If KCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.King
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.King
             PrintScoreQuatorze(Players.South, 3)
         End If
         If QCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Queen
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Queen
             PrintScoreQuatorze(Players.South, 3)
         End If
         If JCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Jack
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Jack
             PrintScoreQuatorze(Players.South, 3)
         End If
         If TenCount = 3 Then
-            NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Ten
+            NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Ten
             PrintScoreQuatorze(Players.South, 3)
         End If
 
-        NumQuatorzeMade(1) = 0 : ValQuatorze(1) = Ranks.NoRank
+        NumQuatorzeMade(Players.South) = 0 : ValQuatorze(Players.South) = Ranks.NoRank
 
     End Sub
 #End Region

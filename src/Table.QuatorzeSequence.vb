@@ -5,7 +5,7 @@ Partial Public Class Table
 
     Private Sub CheckQuatorzeNTwo()
 
-        NumQuatorzeMade(2) = 0
+        NumQuatorzeMade(Players.North) = 0
         ' A 32-card deck has four cards of each rank, so a Byte counter never goes above 4.
         Dim intCountTen As Byte = 0
         Dim intCountKnave As Byte = 0
@@ -33,67 +33,67 @@ Partial Public Class Table
         ' Unlike CheckQuatorzeNOne, every rank with four or three cards is scored here, four cards
         ' for 14 and three for 3, so one hand can be scored more than once.
         If intCountAce = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Ace
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Ace
             PrintScoreQuatorze(Players.North, 14)
         End If
         If intCountKing = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.King
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.King
             PrintScoreQuatorze(Players.North, 14)
         End If
         If intCountQueen = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Queen
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Queen
             PrintScoreQuatorze(Players.North, 14)
         End If
         If intCountKnave = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Jack
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Jack
             PrintScoreQuatorze(Players.North, 14)
         End If
         If intCountTen = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Ten
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Ten
             PrintScoreQuatorze(Players.North, 14)
         End If
 
         If intCountAce = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Ace
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Ace
             PrintScoreQuatorze(Players.North, 3)
         End If
         If intCountKing = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.King
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.King
             PrintScoreQuatorze(Players.North, 3)
         End If
         If intCountQueen = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Queen
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Queen
             PrintScoreQuatorze(Players.North, 3)
         End If
         If intCountKnave = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Jack
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Jack
             PrintScoreQuatorze(Players.North, 3)
         End If
         If intCountTen = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Ten
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Ten
             PrintScoreQuatorze(Players.North, 3)
         End If
 
 
         ' North's claim is cleared after scoring, so later checks see a count of 0 and NoRank.
-        NumQuatorzeMade(2) = 0
-        ValQuatorze(2) = Ranks.NoRank
+        NumQuatorzeMade(Players.North) = 0
+        ValQuatorze(Players.North) = Ranks.NoRank
     End Sub
     ''' <summary>
     ''' This counts the cards of each rank in North's hand, Tens up to Aces.
     ''' </summary>
     Private Sub CheckQuatorzeNOne()
-        NumQuatorzeMade(2) = 0
+        NumQuatorzeMade(Players.North) = 0
         Dim intCountTen As Byte = 0
         Dim intCountKnave As Byte = 0
         Dim intCountQueen As Byte = 0
@@ -120,117 +120,116 @@ Partial Public Class Table
         ' order is Ace, King, Queen, Jack, Ten. The set is stored as North's claim for
         ' CheckWinnerQuatorze, and it is announced only when North is elder.
         If intCountAce = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Ace
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Ace
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Quatorze Aces.", Mode.Normal)
             End If
         ElseIf intCountKing = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.King
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.King
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Quatorze Kings.", Mode.Normal)
             End If
         ElseIf intCountQueen = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Queen
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Queen
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Quatorze Queens.", Mode.Normal)
             End If
         ElseIf intCountKnave = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Jack
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Jack
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Quatorze Jacks.", Mode.Normal)
             End If
         ElseIf intCountTen = 4 Then
-            NumQuatorzeMade(2) = 4
-            ValQuatorze(2) = Ranks.Ten
+            NumQuatorzeMade(Players.North) = 4
+            ValQuatorze(Players.North) = Ranks.Ten
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Quatorze Tens.", Mode.Normal)
             End If
         ElseIf intCountAce = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Ace
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Ace
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Trio Aces.", Mode.Normal)
             End If
         ElseIf intCountKing = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.King
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.King
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Trio Kings.", Mode.Normal)
             End If
         ElseIf intCountQueen = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Queen
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Queen
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Trio Queens.", Mode.Normal)
             End If
         ElseIf intCountKnave = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Jack
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Jack
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Trio Jacks.", Mode.Normal)
             End If
         ElseIf intCountTen = 3 Then
-            NumQuatorzeMade(2) = 3
-            ValQuatorze(2) = Ranks.Ten
+            NumQuatorzeMade(Players.North) = 3
+            ValQuatorze(Players.North) = Ranks.Ten
             If Elder = Players.North Then
                 UpdateStatus(My.Settings.Nname & " Trio Tens.", Mode.Normal)
             End If
         Else
-            NumQuatorzeMade(2) = 0
-            ValQuatorze(2) = Ranks.NoRank
-            If Elder = Players.North AndAlso NumQuatorzeMade(2) = 0 Then
+            NumQuatorzeMade(Players.North) = 0
+            ValQuatorze(Players.North) = Ranks.NoRank
+            If Elder = Players.North AndAlso NumQuatorzeMade(Players.North) = 0 Then
                 UpdateStatus(My.Settings.Nname & " Quatorze Pass", Mode.Normal)
             End If
         End If
     End Sub
 
     Private Sub CheckWinnerQuatorze()
-        ' Index 1 holds South's claim and index 2 holds North's. Four of a kind beats three, and
-        ' equal counts are decided by rank.
-        If NumQuatorzeMade(1) = 0 And NumQuatorzeMade(2) = 0 Then
+        ' Four of a kind beats three, and equal counts are decided by rank.
+        If NumQuatorzeMade(Players.South) = 0 And NumQuatorzeMade(Players.North) = 0 Then
             UpdateStatus("Nobody has Quatorze.", Mode.Normal)
-            QuatorzeToBeMade(1) = False
-            QuatorzeToBeMade(2) = False
+            QuatorzeToBeMade(Players.South) = False
+            QuatorzeToBeMade(Players.North) = False
         Else
             If Elder = Players.South Then
-                If NumQuatorzeMade(1) > NumQuatorzeMade(2) Then
+                If NumQuatorzeMade(Players.South) > NumQuatorzeMade(Players.North) Then
                     UpdateStatus(My.Settings.Nname & " GOOD.", Mode.Normal)
-                    NumQuatorzeMade(1) = 0
+                    NumQuatorzeMade(Players.South) = 0
                     ' South's count is cleared before CheckQuatorzePlayerTwo runs.
                     CheckQuatorzePlayerTwo()
-                ElseIf NumQuatorzeMade(1) < NumQuatorzeMade(2) Then
-                    If NumQuatorzeMade(2) = 4 Then
+                ElseIf NumQuatorzeMade(Players.South) < NumQuatorzeMade(Players.North) Then
+                    If NumQuatorzeMade(Players.North) = 4 Then
                         UpdateStatus(My.Settings.Nname & " NOT GOOD Quatorze.", Mode.Normal)
                     End If
-                    If NumQuatorzeMade(2) = 3 Then
+                    If NumQuatorzeMade(Players.North) = 3 Then
                         UpdateStatus(My.Settings.Nname & " NOT GOOD Trio.", Mode.Normal)
                     End If
                     ' North's set is marked to be made and South's flag is cleared.
-                    QuatorzeToBeMade(2) = True
-                    QuatorzeToBeMade(1) = False
-                ElseIf NumQuatorzeMade(1) = NumQuatorzeMade(2) Then
+                    QuatorzeToBeMade(Players.North) = True
+                    QuatorzeToBeMade(Players.South) = False
+                ElseIf NumQuatorzeMade(Players.South) = NumQuatorzeMade(Players.North) Then
                     UpdateStatus(My.Settings.Nname & " EQUAL", Mode.Normal)
-                    If ValQuatorze(1) = Ranks.Ace Then UpdateStatus(My.Settings.Pname & " Aces.", Mode.Normal)
-                    If ValQuatorze(1) = Ranks.King Then UpdateStatus(My.Settings.Pname & " Kings.", Mode.Normal)
-                    If ValQuatorze(1) = Ranks.Queen Then UpdateStatus(My.Settings.Pname & " Queens.", Mode.Normal)
-                    If ValQuatorze(1) = Ranks.Jack Then UpdateStatus(My.Settings.Pname & " Jacks.", Mode.Normal)
-                    If ValQuatorze(1) = Ranks.Ten Then UpdateStatus(My.Settings.Pname & " Tens.", Mode.Normal)
+                    If ValQuatorze(Players.South) = Ranks.Ace Then UpdateStatus(My.Settings.Pname & " Aces.", Mode.Normal)
+                    If ValQuatorze(Players.South) = Ranks.King Then UpdateStatus(My.Settings.Pname & " Kings.", Mode.Normal)
+                    If ValQuatorze(Players.South) = Ranks.Queen Then UpdateStatus(My.Settings.Pname & " Queens.", Mode.Normal)
+                    If ValQuatorze(Players.South) = Ranks.Jack Then UpdateStatus(My.Settings.Pname & " Jacks.", Mode.Normal)
+                    If ValQuatorze(Players.South) = Ranks.Ten Then UpdateStatus(My.Settings.Pname & " Tens.", Mode.Normal)
                     ' This rank comparison relies on the numeric order of Ranks. If the ranks are
                     ' equal, neither branch runs and no flag is set.
-                    If ValQuatorze(2) > ValQuatorze(1) Then
-                        If ValQuatorze(2) = Ranks.Ace Then UpdateStatus(My.Settings.Nname & " NOT GOOD Aces.", Mode.Normal)
-                        If ValQuatorze(2) = Ranks.King Then UpdateStatus(My.Settings.Nname & " NOT GOOD Kings.", Mode.Normal)
-                        If ValQuatorze(2) = Ranks.Queen Then UpdateStatus(My.Settings.Nname & " NOT GOOD Queens.", Mode.Normal)
-                        If ValQuatorze(2) = Ranks.Jack Then UpdateStatus(My.Settings.Nname & " NOT GOOD Jacks.", Mode.Normal)
-                        If ValQuatorze(2) = Ranks.Ten Then UpdateStatus(My.Settings.Nname & " NOT GOOD Tens.", Mode.Normal)
+                    If ValQuatorze(Players.North) > ValQuatorze(Players.South) Then
+                        If ValQuatorze(Players.North) = Ranks.Ace Then UpdateStatus(My.Settings.Nname & " NOT GOOD Aces.", Mode.Normal)
+                        If ValQuatorze(Players.North) = Ranks.King Then UpdateStatus(My.Settings.Nname & " NOT GOOD Kings.", Mode.Normal)
+                        If ValQuatorze(Players.North) = Ranks.Queen Then UpdateStatus(My.Settings.Nname & " NOT GOOD Queens.", Mode.Normal)
+                        If ValQuatorze(Players.North) = Ranks.Jack Then UpdateStatus(My.Settings.Nname & " NOT GOOD Jacks.", Mode.Normal)
+                        If ValQuatorze(Players.North) = Ranks.Ten Then UpdateStatus(My.Settings.Nname & " NOT GOOD Tens.", Mode.Normal)
 
-                        QuatorzeToBeMade(2) = True
-                        QuatorzeToBeMade(1) = False
-                    ElseIf ValQuatorze(2) < ValQuatorze(1) Then
+                        QuatorzeToBeMade(Players.North) = True
+                        QuatorzeToBeMade(Players.South) = False
+                    ElseIf ValQuatorze(Players.North) < ValQuatorze(Players.South) Then
                         UpdateStatus(My.Settings.Nname & " GOOD.", Mode.Normal)
                         CheckQuatorzePlayerTwo()
                         FirstTime = False
@@ -240,24 +239,24 @@ Partial Public Class Table
 
             If Elder = Players.North Then
                 ' If North holds more cards of a kind, CheckQuatorzeNTwo scores North's set.
-                If NumQuatorzeMade(2) > NumQuatorzeMade(1) Then
+                If NumQuatorzeMade(Players.North) > NumQuatorzeMade(Players.South) Then
                     UpdateStatus(My.Settings.Pname & " GOOD.", Mode.Normal)
                     CheckQuatorzeNTwo()
-                ElseIf NumQuatorzeMade(2) < NumQuatorzeMade(1) Then
+                ElseIf NumQuatorzeMade(Players.North) < NumQuatorzeMade(Players.South) Then
                     UpdateStatus(My.Settings.Pname & " NOT GOOD.", Mode.Normal)
-                    QuatorzeToBeMade(1) = True
-                    QuatorzeToBeMade(2) = False
-                ElseIf NumQuatorzeMade(2) = NumQuatorzeMade(2) Then
+                    QuatorzeToBeMade(Players.South) = True
+                    QuatorzeToBeMade(Players.North) = False
+                ElseIf NumQuatorzeMade(Players.North) = NumQuatorzeMade(Players.North) Then
                     UpdateStatus(My.Settings.Pname & " EQUAL", Mode.Normal)
-                    If ValQuatorze(2) = Ranks.Ace Then UpdateStatus(My.Settings.Nname & " Aces.", Mode.Normal)
-                    If ValQuatorze(2) = Ranks.King Then UpdateStatus(My.Settings.Nname & " Kings.", Mode.Normal)
-                    If ValQuatorze(2) = Ranks.Queen Then UpdateStatus(My.Settings.Nname & " Queens.", Mode.Normal)
-                    If ValQuatorze(2) = Ranks.Jack Then UpdateStatus(My.Settings.Nname & " Jacks.", Mode.Normal)
-                    If ValQuatorze(2) = Ranks.Ten Then UpdateStatus(My.Settings.Nname & " Tens.", Mode.Normal)
-                    If ValQuatorze(1) > ValQuatorze(2) Then
+                    If ValQuatorze(Players.North) = Ranks.Ace Then UpdateStatus(My.Settings.Nname & " Aces.", Mode.Normal)
+                    If ValQuatorze(Players.North) = Ranks.King Then UpdateStatus(My.Settings.Nname & " Kings.", Mode.Normal)
+                    If ValQuatorze(Players.North) = Ranks.Queen Then UpdateStatus(My.Settings.Nname & " Queens.", Mode.Normal)
+                    If ValQuatorze(Players.North) = Ranks.Jack Then UpdateStatus(My.Settings.Nname & " Jacks.", Mode.Normal)
+                    If ValQuatorze(Players.North) = Ranks.Ten Then UpdateStatus(My.Settings.Nname & " Tens.", Mode.Normal)
+                    If ValQuatorze(Players.South) > ValQuatorze(Players.North) Then
                         UpdateStatus(My.Settings.Pname & " NOT GOOD.", Mode.Normal)
-                        QuatorzeToBeMade(1) = True
-                        QuatorzeToBeMade(2) = False
+                        QuatorzeToBeMade(Players.South) = True
+                        QuatorzeToBeMade(Players.North) = False
                     Else
                         UpdateStatus(My.Settings.Pname & " GOOD.", Mode.Normal)
                         CheckQuatorzeNTwo()
@@ -275,8 +274,8 @@ Partial Public Class Table
         ' Setting FirstTime back to True lets the next card clicked set the rank again. South's
         ' count and rank are cleared with it.
         FirstTime = True
-        NumQuatorzeMade(1) = 0
-        ValQuatorze(1) = Ranks.NoRank
+        NumQuatorzeMade(Players.South) = 0
+        ValQuatorze(Players.South) = Ranks.NoRank
         SortSouthSuits()
 
     End Sub
@@ -300,12 +299,12 @@ Partial Public Class Table
             ' The first card accepted after a reset fixes the rank that every later card must
             ' match.
             If FirstTime = True Then
-                ValQuatorze(1) = Cards(TheCard).Value
+                ValQuatorze(Players.South) = Cards(TheCard).Value
                 FirstTime = False
 
             End If
 
-            If Not Cards(TheCard).Value = ValQuatorze(1) Then
+            If Not Cards(TheCard).Value = ValQuatorze(Players.South) Then
                 MessageBox.Show(My.Settings.Pname & " this card is not of same value.Click De-select to start again or card right suit.", _
                                 "Wrong Suit", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
 
@@ -317,7 +316,7 @@ Partial Public Class Table
                 TheCards(TheCard).BackColor = Color.Blue
                 ' The count rises once for each accepted card and becomes South's claim in
                 ' CheckWinnerQuatorze.
-                NumQuatorzeMade(1) += 1
+                NumQuatorzeMade(Players.South) += 1
                 TheCards(TheCard).Top = (TheCards(TheCard).Top - 10)
                 ' The declare button appears only once at least one card has been accepted.
                 BtnDeclare.Visible = True
@@ -334,10 +333,10 @@ Partial Public Class Table
         ' This clears South's run selection: suit, length, last clicked card and top card. The
         ' next card picked then starts a new run.
         FirstTime = True
-        SuitPoints(1) = Suits.NoSuit
-        NumSequenceMade(1) = 0
+        SuitPoints(Players.South) = Suits.NoSuit
+        NumSequenceMade(Players.South) = 0
         LastClickedSeq = 0
-        HighestCardSequence(1) = Ranks.NoRank
+        HighestCardSequence(Players.South) = Ranks.NoRank
         SortSouthSuits()
     End Sub
 
@@ -416,23 +415,23 @@ Partial Public Class Table
                 If SecondValue >= 2 Then
 
 
-                    NumSequenceMade(1) = SecondValue + 1
+                    NumSequenceMade(Players.South) = SecondValue + 1
 
                     ' The suit is read from the card where the chain broke, which is the top card
                     ' of the run and so has the run's suit.
-                    TheSeqSuit(1) = CType(Cards(CardsHand(count)).TheSuit, Suits)
+                    TheSeqSuit(Players.South) = CType(Cards(CardsHand(count)).TheSuit, Suits)
 
-                    If NumSequenceMade(1) = 3 Then
+                    If NumSequenceMade(Players.South) = 3 Then
                         PrintScoreSequence(Players.South, 3)
-                    ElseIf NumSequenceMade(1) = 4 Then
+                    ElseIf NumSequenceMade(Players.South) = 4 Then
                         PrintScoreSequence(Players.South, 4)
-                    ElseIf NumSequenceMade(1) = 5 Then
+                    ElseIf NumSequenceMade(Players.South) = 5 Then
                         PrintScoreSequence(Players.South, 5)
-                    ElseIf NumSequenceMade(1) = 6 Then
+                    ElseIf NumSequenceMade(Players.South) = 6 Then
                         PrintScoreSequence(Players.South, 6)
-                    ElseIf NumSequenceMade(1) = 7 Then
+                    ElseIf NumSequenceMade(Players.South) = 7 Then
                         PrintScoreSequence(Players.South, 7)
-                    ElseIf NumSequenceMade(1) = 8 Then
+                    ElseIf NumSequenceMade(Players.South) = 8 Then
                         ' With a 32-card deck a suit holds at most 8 ranks, so 8 is the longest
                         ' run possible.
                         PrintScoreSequence(Players.South, 8)
@@ -498,26 +497,26 @@ Partial Public Class Table
                 If SecondValue >= 2 Then
 
 
-                    NumSequenceMade(2) = CType(SecondValue + 1, Byte)
-                    TheSeqSuit(2) = Cards(CardsHand(count)).TheSuit
+                    NumSequenceMade(Players.North) = CType(SecondValue + 1, Byte)
+                    TheSeqSuit(Players.North) = Cards(CardsHand(count)).TheSuit
 
-                    If NumSequenceMade(2) = 3 Then
+                    If NumSequenceMade(Players.North) = 3 Then
 
                         PrintScoreSequence(Players.North, 3)
 
-                    ElseIf NumSequenceMade(2) = 4 Then
+                    ElseIf NumSequenceMade(Players.North) = 4 Then
 
                         PrintScoreSequence(Players.North, 4)
-                    ElseIf NumSequenceMade(2) = 5 Then
+                    ElseIf NumSequenceMade(Players.North) = 5 Then
 
                         PrintScoreSequence(Players.North, 5)
-                    ElseIf NumSequenceMade(2) = 6 Then
+                    ElseIf NumSequenceMade(Players.North) = 6 Then
 
                         PrintScoreSequence(Players.North, 6)
-                    ElseIf NumSequenceMade(2) = 7 Then
+                    ElseIf NumSequenceMade(Players.North) = 7 Then
 
                         PrintScoreSequence(Players.North, 7)
-                    ElseIf NumSequenceMade(2) = 8 Then
+                    ElseIf NumSequenceMade(Players.North) = 8 Then
 
                         PrintScoreSequence(Players.North, 8)
                     End If

@@ -36,7 +36,7 @@ Public Class JobTests
                  Form.NewGameToolStripMenuItem.PerformClick()
                  Assert.True(Bot.Said("you are in the middle of a game"))
                  Assert.True(Form.BtnDealCards.Visible)
-                 Assert.Equal(12, NumTricksWon(1) + NumTricksWon(2))
+                 Assert.Equal(12, NumTricksWon(Players.South) + NumTricksWon(Players.North))
              End Sub)
     End Sub
 
@@ -98,7 +98,7 @@ Public Class JobTests
                                 Dim Suit As List(Of Integer) = Hand.Where(Function(c) Cards(c).TheSuit = Cards(Hand(0)).TheSuit).ToList()
                                 For Each c As Integer In Suit : ClickCard(c) : Next
                                 ClickCard(Hand.First(Function(c) Cards(c).TheSuit <> Cards(Hand(0)).TheSuit))
-                                Count = NumPointsMade(1) : Button = Form.BtnDeclare.Text
+                                Count = NumPointsMade(Players.South) : Button = Form.BtnDeclare.Text
                                 Assert.Equal(Suit.Count, Count)
                                 Form.BtnDeclare.PerformClick()
                                 Return True
@@ -119,7 +119,7 @@ Public Class JobTests
                                 Dim Hand As List(Of Integer) = Held(CardPosition.InHandPlayer)
                                 Dim Suit As List(Of Integer) = Hand.GroupBy(Function(c) Cards(c).TheSuit).First(Function(g) g.Count() >= 2).ToList()
                                 ClickCard(Suit.Last()) : ClickCard(Suit.First())
-                                Assert.Equal(1, NumSequenceMade(1))
+                                Assert.Equal(1, NumSequenceMade(Players.South))
                                 Form.BtnDeclare.PerformClick()
                                 Assert.True(CheckSequence)
                                 Form.BtnPass.PerformClick()
@@ -142,10 +142,10 @@ Public Class JobTests
                                 Dim Low As Integer = Hand.FirstOrDefault(Function(c) Cards(c).Value < Ranks.Ten)
                                 If Low > 0 Then
                                     ClickCard(Low)
-                                    Refused = Bot.Said("Quatorze cards must be value of 10 or higher") AndAlso NumQuatorzeMade(1) = 0
+                                    Refused = Bot.Said("Quatorze cards must be value of 10 or higher") AndAlso NumQuatorzeMade(Players.South) = 0
                                 End If
                                 ClickCard(Hand.First(Function(c) Cards(c).Value >= Ranks.Ten))
-                                Assert.Equal(1, NumQuatorzeMade(1))
+                                Assert.Equal(1, NumQuatorzeMade(Players.South))
                                 Form.BtnDeclare.PerformClick()
                                 Form.BtnPass.PerformClick()
                                 Return True
@@ -171,11 +171,11 @@ Public Class JobTests
                  Form.NewGameToolStripMenuItem.PerformClick()
                  Assert.Equal(12, Tricks)
                  Assert.True(FaceUp)
-                 Assert.Equal(12, NumTricksWon(1) + NumTricksWon(2))
+                 Assert.Equal(12, NumTricksWon(Players.South) + NumTricksWon(Players.North))
                  Assert.Empty(Held(CardPosition.InHandPlayer).Concat(Held(CardPosition.InHandOpponent)))
                  Assert.Contains("Last Trick Won.", Bot.Log())
                  Assert.Matches("(for the cards|No score hand Equal)", Bot.Log())
-                 Assert.EndsWith(" " & GameScores(1), Form.LblPscore.Text)
+                 Assert.EndsWith(" " & GameScores(Players.South), Form.LblPscore.Text)
                  Assert.True(Form.BtnDealCards.Visible)
              End Sub)
     End Sub
@@ -194,7 +194,7 @@ Public Class JobTests
                  Assert.Equal(6, Dealers.Count)
                  Assert.All(Enumerable.Range(1, 5), Sub(i) Assert.NotEqual(Dealers(i - 1), Dealers(i)))
                  Assert.Equal("Round 6 of Six.", Form.LblDealNum.Text)
-                 Dim Won As Boolean = GameScores(1) > GameScores(2)
+                 Dim Won As Boolean = GameScores(Players.South) > GameScores(Players.North)
                  Assert.True(Bot.Said(If(Won, "you won this game", "you lost this game")))
                  Settings.Reload()
                  Assert.Equal(If(Won, 1, 0), Settings.NGWP)

@@ -5,7 +5,7 @@ Public Class RuleTests
     End Function
 
     Private Shared Sub Scores(South As Integer, North As Integer)
-        GameScores(1) = South : GameScores(2) = North
+        GameScores(Players.South) = South : GameScores(Players.North) = North
     End Sub
 
     <Fact>
@@ -27,23 +27,23 @@ Public Class RuleTests
     Public Sub PointGoesToMoreCardsThenMorePipsAndATieScoresNobody()
         Play(Sub(Form, Bot)
                  Elder = Players.South : Scores(0, 0)
-                 NumPointsMade(1) = 5 : NumPointsMade(2) = 4
+                 NumPointsMade(Players.South) = 5 : NumPointsMade(Players.North) = 4
                  Run(Form, "CheckWinnerPoints")
-                 Assert.Equal(5, GameScores(1))
+                 Assert.Equal(5, GameScores(Players.South))
 
-                 Scores(0, 0) : NumPointsMade(2) = 5 : CardPipValues(1) = 45 : CardPipValues(2) = 48
+                 Scores(0, 0) : NumPointsMade(Players.North) = 5 : CardPipValues(Players.South) = 45 : CardPipValues(Players.North) = 48
                  Run(Form, "CheckWinnerPoints")
-                 Assert.True(PointToBeMade(2))
-                 Assert.Equal(0, GameScores(1) + GameScores(2))
+                 Assert.True(PointToBeMade(Players.North))
+                 Assert.Equal(0, GameScores(Players.South) + GameScores(Players.North))
 
-                 Elder = Players.North : PointToBeMade(1) = False : PointToBeMade(2) = False : CardPipValues(1) = 48 : CardPipValues(2) = 45
+                 Elder = Players.North : PointToBeMade(Players.South) = False : PointToBeMade(Players.North) = False : CardPipValues(Players.South) = 48 : CardPipValues(Players.North) = 45
                  Run(Form, "CheckWinnerPoints")
-                 Assert.True(PointToBeMade(1))
+                 Assert.True(PointToBeMade(Players.South))
 
-                 CardPipValues(2) = 48
+                 CardPipValues(Players.North) = 48
                  Run(Form, "CheckWinnerPoints")
                  Assert.EndsWith("Points equal, nobody scores." & vbCrLf, Bot.Log())
-                 Assert.Equal(0, GameScores(1) + GameScores(2))
+                 Assert.Equal(0, GameScores(Players.South) + GameScores(Players.North))
              End Sub)
     End Sub
 
@@ -55,30 +55,30 @@ Public Class RuleTests
                               C(Ranks.Seven, Suits.Clubs), C(Ranks.Nine, Suits.Clubs), C(Ranks.Jack, Suits.Clubs)})
                  Elder = Players.South : Scores(0, 0)
                  Run(Form, "CheckSequenceNorth")
-                 Assert.Equal(4, NumSequenceMade(2))
-                 Assert.Equal(Ranks.Ten, HighestCardSequence(2))
-                 Assert.Equal(Suits.Hearts, TheSeqSuit(2))
+                 Assert.Equal(4, NumSequenceMade(Players.North))
+                 Assert.Equal(Ranks.Ten, HighestCardSequence(Players.North))
+                 Assert.Equal(Suits.Hearts, TheSeqSuit(Players.North))
 
-                 NumSequenceMade(1) = 3
+                 NumSequenceMade(Players.South) = 3
                  Run(Form, "CheckWinnerSequence")
                  Assert.Contains("Emily NOT GOOD Sequence Quart(4)", Bot.Log())
-                 Assert.True(SeqToBeMade(2))
+                 Assert.True(SeqToBeMade(Players.North))
 
-                 NumSequenceMade(1) = 4 : NumSequenceMade(2) = 4 : HighestCardSequence(1) = Ranks.Ace
+                 NumSequenceMade(Players.South) = 4 : NumSequenceMade(Players.North) = 4 : HighestCardSequence(Players.South) = Ranks.Ace
                  Run(Form, "CheckWinnerSequence")
-                 Assert.Equal(4, GameScores(1))
+                 Assert.Equal(4, GameScores(Players.South))
 
-                 NumSequenceMade(1) = 4 : HighestCardSequence(1) = Ranks.Ten : SeqToBeMade(2) = False
+                 NumSequenceMade(Players.South) = 4 : HighestCardSequence(Players.South) = Ranks.Ten : SeqToBeMade(Players.North) = False
                  Run(Form, "CheckWinnerSequence")
                  Assert.EndsWith("Sequence value same - No score." & vbCrLf, Bot.Log())
-                 Assert.False(SeqToBeMade(1) Or SeqToBeMade(2))
+                 Assert.False(SeqToBeMade(Players.South) Or SeqToBeMade(Players.North))
 
                  ' The longest run keeps its length, high card and suit over a shorter run in the same suit and one in a later suit.
                  Give(South, {C(Ranks.Seven, Suits.Diamonds), C(Ranks.Eight, Suits.Diamonds), C(Ranks.Nine, Suits.Diamonds), C(Ranks.Ten, Suits.Diamonds),
                               C(Ranks.Queen, Suits.Diamonds), C(Ranks.King, Suits.Diamonds), C(Ranks.Ace, Suits.Diamonds),
                               C(Ranks.Seven, Suits.Spades), C(Ranks.Eight, Suits.Spades), C(Ranks.Nine, Suits.Spades)})
                  Run(Form, "CheckSequenceNorth")
-                 Assert.Equal({4, Ranks.Ten, Suits.Diamonds}, {CInt(NumSequenceMade(2)), CInt(HighestCardSequence(2)), CInt(TheSeqSuit(2))})
+                 Assert.Equal({4, Ranks.Ten, Suits.Diamonds}, {CInt(NumSequenceMade(Players.North)), CInt(HighestCardSequence(Players.North)), CInt(TheSeqSuit(Players.North))})
              End Sub)
     End Sub
 
@@ -91,16 +91,16 @@ Public Class RuleTests
                  Give(Tens.Concat(Jacks).ToArray(), Kings)
                  Elder = Players.South : Scores(0, 0)
                  Run(Form, "CheckQuatorzeNOne")
-                 Assert.Equal({4, Ranks.King}, {CInt(NumQuatorzeMade(2)), CInt(ValQuatorze(2))})
+                 Assert.Equal({4, Ranks.King}, {CInt(NumQuatorzeMade(Players.North)), CInt(ValQuatorze(Players.North))})
 
-                 NumQuatorzeMade(1) = 3 : ValQuatorze(1) = Ranks.Ace
+                 NumQuatorzeMade(Players.South) = 3 : ValQuatorze(Players.South) = Ranks.Ace
                  Run(Form, "CheckWinnerQuatorze")
-                 Assert.True(QuatorzeToBeMade(2))
+                 Assert.True(QuatorzeToBeMade(Players.North))
 
-                 NumQuatorzeMade(1) = 4 : ValQuatorze(1) = Ranks.Ace : QuatorzeToBeMade(2) = False
+                 NumQuatorzeMade(Players.South) = 4 : ValQuatorze(Players.South) = Ranks.Ace : QuatorzeToBeMade(Players.North) = False
                  Run(Form, "CheckWinnerQuatorze")
-                 Assert.False(QuatorzeToBeMade(2))
-                 Assert.Equal(17, GameScores(1))
+                 Assert.False(QuatorzeToBeMade(Players.North))
+                 Assert.Equal(17, GameScores(Players.South))
              End Sub)
     End Sub
 
@@ -130,7 +130,7 @@ Public Class RuleTests
                                  Run(Form, "CheckWinnerTrick")
                              End Sub
                  Elder = Players.South : Scores(5, 5)
-                 NumTricksWon(1) = 0 : NumTricksWon(2) = 0
+                 NumTricksWon(Players.South) = 0 : NumTricksWon(Players.North) = 0
                  Trick(Players.South, C(Ranks.King, Suits.Diamonds), C(Ranks.Ace, Suits.Diamonds))
                  Assert.Equal(Players.North, TrickWinner)
                  Trick(Players.North, C(Ranks.Ace, Suits.Clubs), C(Ranks.Seven, Suits.Hearts))
@@ -138,11 +138,11 @@ Public Class RuleTests
                  Trick(Players.North, C(Ranks.Nine, Suits.Clubs), C(Ranks.Ten, Suits.Clubs))
                  Assert.Equal(Players.South, TrickWinner)
                  Trick(Players.South, C(Ranks.Seven, Suits.Spades), C(Ranks.Ace, Suits.Hearts))
-                 Assert.Equal({2, 7, 7}, {CInt(NumTricksWon(1)), GameScores(1), GameScores(2)})
+                 Assert.Equal({2, 7, 7}, {CInt(NumTricksWon(Players.South)), GameScores(Players.South), GameScores(Players.North)})
 
-                 NumTricksWon(1) = 6 : NumTricksWon(2) = 5
+                 NumTricksWon(Players.South) = 6 : NumTricksWon(Players.North) = 5
                  Trick(Players.South, C(Ranks.Eight, Suits.Spades), C(Ranks.Seven, Suits.Spades))
-                 Assert.Equal(9, GameScores(1))
+                 Assert.Equal(9, GameScores(Players.South))
                  Assert.Contains("Robert Scores 1 Last Trick Won.", Bot.Log())
              End Sub)
     End Sub
@@ -190,9 +190,9 @@ Public Class RuleTests
     Public Sub CardsCapotAndEvenTricksAtTheEndOfADeal()
         Play(Sub(Form, Bot)
                  Dim Deal = Function(South As Byte, North As Byte) As Integer()
-                                NumTricksWon(1) = South : NumTricksWon(2) = North : Scores(0, 0)
+                                NumTricksWon(Players.South) = South : NumTricksWon(Players.North) = North : Scores(0, 0)
                                 Run(Form, "CheckPointsDeal")
-                                Return {GameScores(1), GameScores(2)}
+                                Return {GameScores(Players.South), GameScores(Players.North)}
                             End Function
                  Assert.Equal({10, 0}, Deal(7, 5))
                  Assert.Equal({0, 50}, Deal(0, 12))
@@ -206,17 +206,17 @@ Public Class RuleTests
         Play(Sub(Form, Bot)
                  PiqueMade = False : Elder = Players.North : Scores(30, 0)
                  Run(Form, "CheckPique")
-                 Assert.Equal(30, GameScores(1))
+                 Assert.Equal(30, GameScores(Players.South))
                  Elder = Players.South
                  Run(Form, "CheckPique")
                  Run(Form, "CheckPique")
-                 Assert.Equal(60, GameScores(1))
+                 Assert.Equal(60, GameScores(Players.South))
                  Assert.True(Bot.Said("you score 30 points for Pique"))
 
                  RepiqueMade = False : Scores(0, 30)
                  Run(Form, "CheckRepique")
                  Run(Form, "CheckRepique")
-                 Assert.Equal(90, GameScores(2))
+                 Assert.Equal(90, GameScores(Players.North))
              End Sub)
     End Sub
 
@@ -234,11 +234,11 @@ Public Class RuleTests
         Play(Sub(Form, Bot)
                  Dim LastDeal = Function(South As Integer, North As Integer) As Integer()
                                     Give(Enumerable.Range(1, 12).ToArray(), Enumerable.Range(21, 12).ToArray())
-                                    NumTricksWon(1) = 0 : NumTricksWon(2) = 0 : NumDeals = 6 : Scores(South, North)
+                                    NumTricksWon(Players.South) = 0 : NumTricksWon(Players.North) = 0 : NumDeals = 6 : Scores(South, North)
                                     Dealer = Players.South : Elder = Players.North
                                     Run(Form, "PlayFirstCardN")
                                     Run(Form, "PlayingHand")
-                                    Return {GameScores(1) - South, GameScores(2) - North}
+                                    Return {GameScores(Players.South) - South, GameScores(Players.North) - North}
                                 End Function
                  LastDeal(1000, 1)
                  Assert.True(Bot.Said("well done, you won this game"))
