@@ -10,14 +10,14 @@ Partial Public Class Table
         'Cart Blanche Check
         If CheckCartBlanche(Players.South) = True Then
             GameScores(Players.South) += 10
-            LblPscore.Text = My.Settings.Pname & " Game Score: " & CStr(GameScores(Players.South))
+            LblPscore.Text = My.Settings.Pname & " Game Score: " & GameScores(Players.South)
             UpdateStatus(My.Settings.Pname & " Scores 10 for Cart Blanche.", 1)
             MessageBox.Show(My.Settings.Pname & " you score 10 points for Carte Blanche, meaning you have no picture cards dealt to your hand.", "Card Blanche", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         End If
 
         If CheckCartBlanche(Players.North) = True Then
             GameScores(Players.North) += 10
-            LblNscore.Text = My.Settings.Nname & " Game Score: " & CStr(GameScores(Players.North))
+            LblNscore.Text = My.Settings.Nname & " Game Score: " & GameScores(Players.North)
             UpdateStatus(My.Settings.Nname & " Scores 10 for Cart Blanche.", 1)
             MessageBox.Show(My.Settings.Nname & " scores 10 points for Carte Blanche, meaning there are no picture cards dealt to hand.", "Card Blanche", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
         End If
@@ -100,7 +100,6 @@ Partial Public Class Table
     ''' </summary>
     Private Function GetCardPlayN() As Short
         'This function will determine what cards should be played by the north pair
-        Dim x As Short = 0
         Dim col As Short
         Dim FoundCard As Boolean
 
@@ -496,7 +495,7 @@ Partial Public Class Table
             End If
         End If
 
-        Return x
+        Return 0
 
     End Function
 

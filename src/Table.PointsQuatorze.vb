@@ -184,7 +184,6 @@ Partial Public Class Table
     ''' accepted since FirstTime was set.
     ''' </summary>
     Private Sub ClickForPointsSouth(ByVal TheCard As Short)
-        Dim YesNo As DialogResult
         If PlayersTurn = False Then
             Exit Sub
         End If
@@ -203,7 +202,7 @@ Partial Public Class Table
         ' right suit or de-select.
         If Cards(TheCard).TheSuit <> SuitPoints(Players.South) Then
 
-            YesNo = MessageBox.Show(My.Settings.Pname & " this card is not same suit. Click De-select to start again or card right suit.", "Wrong Suit", _
+            MessageBox.Show(My.Settings.Pname & " this card is not same suit. Click De-select to start again or card right suit.", "Wrong Suit", _
                                     MessageBoxButtons.OK, MessageBoxIcon.Hand, _
                                     MessageBoxDefaultButton.Button1)
             Exit Sub

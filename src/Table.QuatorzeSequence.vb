@@ -285,9 +285,8 @@ Partial Public Class Table
         ' Clicks are ignored unless it is the player's turn.
         If PlayersTurn = False Then Return
 
-        ' This compares the rank's numeric value, so ranks below 10 are refused before any
-        ' selection state changes.
-        If Cards(TheCard).Value < 10 Then
+        ' Ranks below Ten are refused before any selection state changes.
+        If Cards(TheCard).Value < Ranks.Ten Then
             MessageBox.Show(My.Settings.Pname & " Quatorze cards must be value of 10 or higher.Click De-select to start again or card right suit.", _
                 "Wrong Card", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Return
@@ -342,14 +341,13 @@ Partial Public Class Table
 
 
     Private Function CheckNextInRun(ByVal CurrentCard As Ranks, ByVal WhatSuit As Suits) As Short
-        Dim TheNextInRun As Short = 0 'Save value just after the run.
 
         'Search all hand and pass down all nnumbers in the hand. 
         'Search to see if there is say A in hand then look for the C
         For count As Short = 1 To UBound(CardsHand)
             ' This relies on Ranks being consecutive numbers, so that CurrentCard + 1 is the next
             ' rank up.
-            If Cards(CardsHand(count)).Value = CType(CurrentCard + 1, Ranks) Then
+            If Cards(CardsHand(count)).Value = CurrentCard + 1 Then
                 If Cards(CardsHand(count)).TheSuit = WhatSuit Then
                     ' Returns the slot index in CardsHand, not the card number. Slots start at 1,
                     ' so 0 is free to mean that no next card was found.
@@ -359,14 +357,13 @@ Partial Public Class Table
         Next
 
 
-        Return TheNextInRun
+        Return 0
 
     End Function
 
     Private Sub CheckOtherSequenceP()
         Dim FirstValue As Integer
         Dim count As Integer
-        Dim intNoMoreRuns As Byte = 0
         Dim intPassValue As Byte = 1
         Dim intCountCard As Integer
         Dim SecondValue As Integer
@@ -380,7 +377,7 @@ Partial Public Class Table
             If Cards(count).Position = CardPosition.InHandPlayer Then
 
                 CardsHand(intPassValue) = count
-                intPassValue = CType(intPassValue + 1, Byte)
+                intPassValue = intPassValue + 1
             End If
         Next
 
@@ -419,7 +416,7 @@ Partial Public Class Table
 
                     ' The suit is read from the card where the chain broke, which is the top card
                     ' of the run and so has the run's suit.
-                    TheSeqSuit(Players.South) = CType(Cards(CardsHand(count)).TheSuit, Suits)
+                    TheSeqSuit(Players.South) = Cards(CardsHand(count)).TheSuit
 
                     If NumSequenceMade(Players.South) = 3 Then
                         PrintScoreSequence(Players.South, 3)
@@ -454,7 +451,6 @@ Partial Public Class Table
     Private Sub CheckOtherSequenceN()
         Dim FirstValue As Short
         Dim count As Short
-        Dim intNoMoreRuns As Byte = 0
         Dim intPassValue As Byte = 1
         Dim intCountCard As Short
         Dim SecondValue As Short
@@ -467,7 +463,7 @@ Partial Public Class Table
             If Cards(count).Position = CardPosition.InHandOpponent Then
 
                 CardsHand(intPassValue) = count
-                intPassValue = CType(intPassValue + 1, Byte)
+                intPassValue = intPassValue + 1
             End If
         Next
 
@@ -490,14 +486,14 @@ Partial Public Class Table
 
                 If FirstValue = 0 Then FirstValue = count
                 count = intCountCard
-                SecondValue = CType(SecondValue + 1, Short)
+                SecondValue = SecondValue + 1
 
             Else
 
                 If SecondValue >= 2 Then
 
 
-                    NumSequenceMade(Players.North) = CType(SecondValue + 1, Byte)
+                    NumSequenceMade(Players.North) = SecondValue + 1
                     TheSeqSuit(Players.North) = Cards(CardsHand(count)).TheSuit
 
                     If NumSequenceMade(Players.North) = 3 Then
@@ -526,7 +522,7 @@ Partial Public Class Table
                 End If
                 FirstValue = 0
                 SecondValue = 0
-                count = CType(count + 1, Short)
+                count += 1
             End If
 
         End While

@@ -181,13 +181,12 @@ Partial Public Class Table
         '                               happen.
         HighestCardSequence(Players.North) = Ranks.NoRank
 
-        ' These hold the longest run found so far in Diamonds, Clubs, Hearts and Spades, in that
-        ' order. A suit is chosen only when its run is strictly longer than the other three, so
-        ' equal lengths select none of them here.
-        Dim mintemp1 As Integer = 0
-        Dim mintemp2 As Integer = 0
-        Dim mintemp3 As Byte = 0
-        Dim mintemp4 As Byte = 0
+        ' These hold the longest run found so far in each suit. A suit is chosen only when its run
+        ' is strictly longer than the other three, so equal lengths select none of them here.
+        Dim LongestDiamonds As Integer = 0
+        Dim LongestClubs As Integer = 0
+        Dim LongestHearts As Byte = 0
+        Dim LongestSpades As Byte = 0
         Dim tempval As Short = 0
         Dim tempcardLow As Short = 0
         Dim tempcardHigh As Short = 0
@@ -239,32 +238,32 @@ Partial Public Class Table
                     End If
                     temp1 = temp1 + 1
 
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Diamonds And NumSequenceMade(Players.North) > mintemp1 Then mintemp1 = NumSequenceMade(Players.North)
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Clubs And NumSequenceMade(Players.North) > mintemp2 Then mintemp2 = NumSequenceMade(Players.North)
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Hearts And NumSequenceMade(Players.North) > mintemp3 Then mintemp3 = NumSequenceMade(Players.North)
-                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Spades And NumSequenceMade(Players.North) > mintemp4 Then mintemp4 = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Diamonds And NumSequenceMade(Players.North) > LongestDiamonds Then LongestDiamonds = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Clubs And NumSequenceMade(Players.North) > LongestClubs Then LongestClubs = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Hearts And NumSequenceMade(Players.North) > LongestHearts Then LongestHearts = NumSequenceMade(Players.North)
+                    If Cards(CardsHand(tempcardLow)).TheSuit = Suits.Spades And NumSequenceMade(Players.North) > LongestSpades Then LongestSpades = NumSequenceMade(Players.North)
 
-                    If mintemp1 > 0 Then
-                        If mintemp1 > mintemp2 And mintemp1 > mintemp3 And mintemp1 > mintemp4 Then
-                            NumSequenceMade(Players.North) = mintemp1
+                    If LongestDiamonds > 0 Then
+                        If LongestDiamonds > LongestClubs And LongestDiamonds > LongestHearts And LongestDiamonds > LongestSpades Then
+                            NumSequenceMade(Players.North) = LongestDiamonds
                             TheSeqSuit(Players.North) = Suits.Diamonds
                         End If
                     End If
-                    If mintemp2 > 0 Then
-                        If mintemp2 > mintemp1 And mintemp2 > mintemp3 And mintemp2 > mintemp4 Then
-                            NumSequenceMade(Players.North) = mintemp2
+                    If LongestClubs > 0 Then
+                        If LongestClubs > LongestDiamonds And LongestClubs > LongestHearts And LongestClubs > LongestSpades Then
+                            NumSequenceMade(Players.North) = LongestClubs
                             TheSeqSuit(Players.North) = Suits.Clubs
                         End If
                     End If
-                    If mintemp3 > 0 Then
-                        If mintemp3 > mintemp1 And mintemp3 > mintemp2 And mintemp3 > mintemp4 Then
-                            NumSequenceMade(Players.North) = mintemp3
+                    If LongestHearts > 0 Then
+                        If LongestHearts > LongestDiamonds And LongestHearts > LongestClubs And LongestHearts > LongestSpades Then
+                            NumSequenceMade(Players.North) = LongestHearts
                             TheSeqSuit(Players.North) = Suits.Hearts
                         End If
                     End If
-                    If mintemp4 > 0 Then
-                        If mintemp4 > mintemp1 And mintemp4 > mintemp2 And mintemp4 > mintemp3 Then
-                            NumSequenceMade(Players.North) = mintemp4
+                    If LongestSpades > 0 Then
+                        If LongestSpades > LongestDiamonds And LongestSpades > LongestClubs And LongestSpades > LongestHearts Then
+                            NumSequenceMade(Players.North) = LongestSpades
                             TheSeqSuit(Players.North) = Suits.Spades
                         End If
                     End If

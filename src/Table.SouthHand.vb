@@ -192,17 +192,17 @@ Partial Public Class Table
         'Called when South has selected card/s to discard and lower button clicked.
         'Moves the selected card/s up to the card area, then plays the sound. Updates the Talon label.
         'Changes position of card/s. Need to move the same number of card/s from the Talon to the player's hand for a strict piquet.
-        Dim YCordinate As Short = 300 'this YCordinate is used when moving cards to the card area to show their is a move happening.
+        Dim XCordinate As Short = 300 'this XCordinate is used when moving cards to the card area to show their is a move happening.
         'Another will be used to actually moving the card that is highlighted
         Dim Selected As Short = 0
-        Dim NumSelected As Boolean = False
+        Dim AnySelected As Boolean = False
         For XX As Short = 1 To 32 'to verify that the player has selected at least a card to discard
             If Cards(XX).Position = CardPosition.DiscardedP Then
-                NumSelected = True
+                AnySelected = True
                 Exit For
             End If
         Next
-        If NumSelected = False Then
+        If AnySelected = False Then
             MessageBox.Show(My.Settings.Pname & " you have not selected any cards to discard. You must select at least one card.", _
                                 "No card selected", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
             Exit Sub
@@ -211,13 +211,13 @@ Partial Public Class Table
         'Move the card up to the action area
         For XX As Short = 1 To 32
             If Cards(XX).Position = CardPosition.DiscardedP Then
-                ' The value is passed as X, so marked cards fan out to the right from 300 in steps
-                ' of 20 at Y 375. Three cards land at 300, 320 and 340.
-                TheCards(XX).Location = New Point(YCordinate, 375)
+                ' Marked cards fan out to the right from 300 in steps of 20 at Y 375. Three cards
+                ' land at 300, 320 and 340.
+                TheCards(XX).Location = New Point(XCordinate, 375)
                 TheCards(XX).BringToFront()
                 TheCards(XX).BorderStyle = BorderStyle.None
                 TheCards(XX).Padding = New Padding(0, 0, 0, 0)
-                YCordinate += 20 'need to incPrease the YCordinate so the cards won't all be placed on top of each other
+                XCordinate += 20 'need to incPrease the XCordinate so the cards won't all be placed on top of each other
                 Selected += 1 'counts how many cards
                 PauseIt() 'Makes it realistic
                 CardSndSlow()
@@ -240,7 +240,7 @@ Partial Public Class Table
                 SortSouthSuits()
                 NumTalon -= 1 'Reduce the talon number
                 Selected -= 1
-                LblTalon.Text = "Talon: " & CStr(NumTalon) 'Update the number in the Talon
+                LblTalon.Text = "Talon: " & NumTalon 'Update the number in the Talon
 
                 ' Drawing stops once one card has come in for each one discarded. The talon label
                 ' is hidden only when that draw emptied the talon.
@@ -272,7 +272,6 @@ Partial Public Class Table
         Dim ClubsValue As Byte = 0
         Dim HeartsValue As Byte = 0
         Dim SpadesValue As Byte = 0
-        Dim ReturnSuit As Suits = Suits.NoSuit
         DiamondsCount = 0 : DiamondsValue = 0
         ClubsCount = 0 : ClubsValue = 0
         HeartsCount = 0 : HeartsValue = 0
@@ -331,7 +330,7 @@ Partial Public Class Table
         If SpadesCount >= 1 Then Return Suits.Spades
 
         ' Still NoSuit only when the player holds no cards.
-        Return ReturnSuit
+        Return Suits.NoSuit
     End Function
 
 End Class

@@ -295,7 +295,6 @@ Partial Public Class Table
     ''' Who other than South or North also returns True.
     ''' </summary>
     Private Function CheckCartBlanche(ByVal Who As Players) As Boolean
-        Dim TakeCard As Boolean = True
 
         '*************************************************************************************
         Select Case Who
@@ -323,7 +322,7 @@ Partial Public Class Table
                     End If
                 Next
         End Select
-        Return TakeCard
+        Return True
     End Function
     ''' <summary>
     ''' Adds the 30-point pique. It goes only to the elder hand, and only once, guarded by
@@ -382,7 +381,7 @@ Partial Public Class Table
     End Sub
     Private Sub CheckSouthDeclarations()
         '*************************************************************************************
-        Dim NearSite As Byte
+        Dim NumInSuit As Byte
         ' Declarations are settled in the order point, sequence, then quatorze, and each is tested
         ' only when its flag is set for South.
         If PointToBeMade(Players.South) Then
@@ -392,38 +391,38 @@ Partial Public Class Table
                     For loopcount As Short = 1 To 32
                         If Cards(loopcount).Position = ModVarsSetUpFuntions.CardPosition.InHandPlayer Then
                             If Cards(loopcount).TheSuit = Suits.Diamonds Then
-                                NearSite += 1
+                                NumInSuit += 1
                             End If
                         End If
                     Next
-                    PrintScoresPoints(Players.South, NearSite)
+                    PrintScoresPoints(Players.South, NumInSuit)
                 Case ModVarsSetUpFuntions.Suits.Clubs
                     For loopcount As Short = 1 To 32
                         If Cards(loopcount).Position = ModVarsSetUpFuntions.CardPosition.InHandPlayer Then
                             If Cards(loopcount).TheSuit = Suits.Clubs Then
-                                NearSite += 1
+                                NumInSuit += 1
                             End If
                         End If
                     Next
-                    PrintScoresPoints(Players.South, NearSite)
+                    PrintScoresPoints(Players.South, NumInSuit)
                 Case ModVarsSetUpFuntions.Suits.Hearts
                     For loopcount As Short = 1 To 32
                         If Cards(loopcount).Position = ModVarsSetUpFuntions.CardPosition.InHandPlayer Then
                             If Cards(loopcount).TheSuit = Suits.Hearts Then
-                                NearSite += 1
+                                NumInSuit += 1
                             End If
                         End If
                     Next
-                    PrintScoresPoints(Players.South, NearSite)
+                    PrintScoresPoints(Players.South, NumInSuit)
                 Case ModVarsSetUpFuntions.Suits.Spades
                     For loopcount As Short = 1 To 32
                         If Cards(loopcount).Position = ModVarsSetUpFuntions.CardPosition.InHandPlayer Then
                             If Cards(loopcount).TheSuit = Suits.Spades Then
-                                NearSite += 1
+                                NumInSuit += 1
                             End If
                         End If
                     Next
-                    PrintScoresPoints(Players.South, NearSite)
+                    PrintScoresPoints(Players.South, NumInSuit)
             End Select
         End If
         If SeqToBeMade(Players.South) Then
